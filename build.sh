@@ -1,0 +1,30 @@
+#!/usr/bin/env bash
+# Builds the suite: the native stand-ins (stubs/native/*.c, gcc) and every project of Suite.slnx.
+# "bash build.sh test" then runs every test assembly (tests/*) under Mono with NUnit, inside xvfb-run,
+# and prints "N passed, N failed"; it exits non-zero when the build or a test fails.
+set -eu
+cd "$(dirname "$0")"
+for c in stubs/native/*.c; do
+  [ -e "$c" ] || continue
+  gcc -shared -fPIC -O2 -Wall -o "stubs/native/$(basename "$c" .c).so" "$c"
+done
+dotnet build Suite.slnx -nologo -v q -clp:ErrorsOnly
+[ "${1:-}" = test ] || exit 0
+
+runner=$(ls "${NUGET_PACKAGES:-$HOME/.nuget/packages}"/nunit.consolerunner/3.16.3/tools/nunit3-console.exe)
+export MONO_IOMAP=all
+rm -rf .test-results; mkdir -p .test-results
+passed=0; failed=0; status=0
+for dll in tests/*/bin/Debug/net48/*.Tests.dll; do
+  name=$(basename "$dll" .dll)
+  xvfb-run -a mono "$runner" "$dll" --noheader --labels=Off --result=".test-results/$name.xml" || status=1
+  xml=".test-results/$name.xml"
+  if [ -f "$xml" ]; then
+    p=$(grep -m1 -o ' passed="[0-9]*"' "$xml" | tr -dc 0-9); f=$(grep -m1 -o ' failed="[0-9]*"' "$xml" | tr -dc 0-9)
+    passed=$((passed + ${p:-0})); failed=$((failed + ${f:-0}))
+  else
+    echo "$name: no result"; failed=$((failed + 1)); status=1
+  fi
+done
+echo "$passed passed, $failed failed"
+[ "$failed" = 0 ] && exit $status || exit 1
