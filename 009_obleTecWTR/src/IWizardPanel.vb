@@ -36,6 +36,11 @@ Public Interface IWizardPanel
         back = 1
         [next] = 2
         cancel = 4
+        ' Other names the panels use for the same buttons.
+        previous = back
+        forward = [next]
+        nextStep = [next]
+        options = [next]
     End Enum
 
     ''' <summary>

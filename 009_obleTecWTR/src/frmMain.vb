@@ -40,6 +40,12 @@ Public Class frmMain
     ''' Ticks left, not flashes left.
     ''' </summary>
     Private cIntCurNoofFlashesLeft As Int32
+    ''' <summary>
+    ''' The step whose panel holds each kind of found content: the analyze panel's for a page mirror.
+    ''' </summary>
+    Public Enum icontextTypes
+        htmlmirror = 3
+    End Enum
 
 #Region " Form Events "
 

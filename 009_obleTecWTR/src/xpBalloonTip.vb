@@ -301,6 +301,16 @@ Public Class xpBalloonTip
 #End Region
 
 #Region "Methods"
+    Public Sub New(ByVal iParent As Control)
+        cCtlParent = iParent
+        cNWwTipMessages = New NativeWindow
+        cTPMParentMessages = New toolTipParentMessages(iParent)
+        cTimAutoPop = New System.Timers.Timer(5000)
+        cTimAutoPop.SynchronizingObject = iParent
+        cIntMaxWith = 250
+        cClrBackColour = SystemColors.Info
+        cClrTextColour = SystemColors.InfoText
+    End Sub
     ''' <summary>
     ''' Disposing only hides the tip, which also destroys the native tooltip window.
     ''' </summary>
