@@ -545,7 +545,8 @@ Public Class frmMain
         Dim cFrmWpH As frmWizardPanelH = cHTePanels.Item("uriselect")
         cFrmWpH.replaceProperty("uri", iURI)
 
-        selectPanelByStepNumber(cFrmWpH.stepNumber)
+        cIntCurrentStepNumber = cFrmWpH.stepNumber
+        selectPanelByStepNumber(cIntCurrentStepNumber)
 
     End Sub
 
