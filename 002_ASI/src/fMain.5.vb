@@ -724,6 +724,18 @@ Partial Public Class fMain
         ProBar.Value = ProBar.Maximum
     End Sub
 
+    Private Sub MoreDriver()
+        Dim More As New frmMore
+
+        More.Width = 500
+        More.Height = 130
+
+        More.MoreDriver(CInt(ListW.SelectedItems(0).SubItems(4).Text))
+        More.Show()
+
+        ProBar.Value = ProBar.Maximum
+    End Sub
+
 #End Region
 
 #Region "Drivers"
@@ -816,6 +828,43 @@ Partial Public Class fMain
         End Try
 
         ProBar.Value = ProBar.Maximum
+        Cursor = Cursors.Default
+    End Sub
+
+
+    Public Sub LoadDrivers()
+        Cursor = Cursors.WaitCursor
+        Dim J As Integer
+
+        Dim CurProcess As ServiceProcess.ServiceController
+        Dim AllProcess() As ServiceProcess.ServiceController
+        AllProcess = ServiceProcess.ServiceController.GetDevices()
+
+        ListW.Visible = True
+        Colection = New Collection
+        ProBar.Value = 0
+        ListW.Items.Clear()
+        ListW.Columns.Clear()
+        ListW.Columns.Add("Driver", 315, HorizontalAlignment.Left)
+        ListW.Columns.Add("Name", 175, HorizontalAlignment.Left)
+        ListW.Columns.Add("Status", 100, HorizontalAlignment.Left)
+        ListW.Columns.Add("Driver Type", 250, HorizontalAlignment.Left)
+        ProBar.Maximum = AllProcess.Length
+        For J = 0 To AllProcess.Length - 1
+            ProBar.Value += 1
+            CurProcess = AllProcess(J)
+            ' As in LoadServices: the 1-based position is the Colection key, kept in subitem 4,
+            ' which the driver actions and MoreDriver read back.
+            Colection.Add(CurProcess, CStr(J + 1), Nothing, Nothing)
+            LWL = ListW.Items.Add(CStr(CurProcess.DisplayName), 26)
+            LWL.SubItems.Add(CStr(CurProcess.ServiceName))
+            LWL.SubItems.Add(CStr(CurProcess.Status.ToString))
+            LWL.SubItems.Add(CStr(CurProcess.ServiceType.ToString))
+            LWL.SubItems.Add(CStr(J + 1))
+        Next
+
+        ProBar.Value = ProBar.Maximum
+
         Cursor = Cursors.Default
     End Sub
 

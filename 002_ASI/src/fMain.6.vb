@@ -145,6 +145,118 @@ Partial Public Class fMain
         End With
     End Sub
 
+    Public Sub FileInfo(ByVal t As Boolean, ByVal s As String)
+        FindDes.Text = "File Path:"
+        ButLoad.Text = "Info"
+        BBut.Text = "Browse..."
+
+        FindDes.Visible = True
+        PathTex.Visible = True
+        ButLoad.Visible = True
+        BBut.Visible = True
+
+        PathTex.Top = ProBar.Top
+        FindDes.Left = ProBar.Width + 6
+        PathTex.Left = ProBar.Width + FindDes.Width + 7
+        ButLoad.Left = ProBar.Width + FindDes.Width + PathTex.Width + 12
+        BBut.Left = ProBar.Width + FindDes.Width + PathTex.Width + ButLoad.Width + 16
+
+        ' In file mode the menu offers "Open" and the attribute settings of the file in str.
+        FFB2.Visible = True
+        FFB1.Text = "Open"
+
+        ListW.Visible = True
+        ProBar.Value = 0
+        ListW.Items.Clear()
+        ListW.Columns.Clear()
+        ListW.Columns.Add("Field", 200, HorizontalAlignment.Left)
+        ListW.Columns.Add("Value", 500, HorizontalAlignment.Left)
+
+        If t = True Then
+            Dim FileOp As New OpenFileDialog
+            FileOp.Filter = "All Files (*.*)|*.*"
+            If FileOp.ShowDialog = Windows.Forms.DialogResult.OK Then
+                str = FileOp.FileName
+                PathTex.Text = str
+            Else
+                Me.Cursor = Cursors.Default
+                Exit Sub
+            End If
+        Else
+            str = s
+        End If
+
+        Dim F As New System.IO.FileInfo(str)
+        Me.Cursor = Cursors.WaitCursor
+        ProBar.Maximum = 11
+
+        LWL = ListW.Items.Add("File Info")
+
+        LWL = ListW.Items.Add("File Name", 40)
+        LWL.SubItems.Add(F.Name)
+        ProBar.Value += 1
+
+        LWL = ListW.Items.Add("Extension", 40)
+        LWL.SubItems.Add(F.Extension)
+        ProBar.Value += 1
+
+        ' Row 3 holds the path: FFB1 (Open) reads it from there.
+        LWL = ListW.Items.Add("File Path", 40)
+        LWL.SubItems.Add(F.FullName)
+        ProBar.Value += 1
+
+        LWL = ListW.Items.Add("Folder", 40)
+        LWL.SubItems.Add(F.DirectoryName)
+        ProBar.Value += 1
+
+        LWL = ListW.Items.Add("File Size(Bytes)", 40)
+        LWL.SubItems.Add(CStr(F.Length))
+        ProBar.Value += 1
+
+        LWL = ListW.Items.Add("File Size(KB)", 40)
+        LWL.SubItems.Add(CStr(F.Length / 1024))
+        ProBar.Value += 1
+
+        LWL = ListW.Items.Add("Creation Time", 40)
+        LWL.SubItems.Add(F.CreationTime.ToString)
+        ProBar.Value += 1
+
+        LWL = ListW.Items.Add("Last Access Time", 40)
+        LWL.SubItems.Add(F.LastAccessTime.ToString)
+        ProBar.Value += 1
+
+        LWL = ListW.Items.Add("Last Write Time", 40)
+        LWL.SubItems.Add(F.LastWriteTime.ToString)
+        ProBar.Value += 1
+
+        LWL = ListW.Items.Add("Attributes", 40)
+        LWL.SubItems.Add(F.Attributes.ToString)
+        ProBar.Value += 1
+
+        LWL = ListW.Items.Add("Read Only", 40)
+        LWL.SubItems.Add(F.IsReadOnly.ToString)
+        ProBar.Value += 1
+
+        CheckAttribute()
+        Me.Cursor = Cursors.Default
+    End Sub
+
+    ''' <summary>
+    ''' Checks the attribute menu items that the file in str carries, and clears the others.
+    ''' </summary>
+    Private Sub CheckAttribute()
+        Dim A As FileAttributes = System.IO.File.GetAttributes(str)
+        Nor.Checked = (A And FileAttributes.Normal) <> 0
+        ReOn.Checked = (A And FileAttributes.ReadOnly) <> 0
+        Hidd.Checked = (A And FileAttributes.Hidden) <> 0
+        Sys.Checked = (A And FileAttributes.System) <> 0
+        Dev.Checked = (A And FileAttributes.Device) <> 0
+        Offl.Checked = (A And FileAttributes.Offline) <> 0
+        Temff.Checked = (A And FileAttributes.Temporary) <> 0
+        Comp.Checked = (A And FileAttributes.Compressed) <> 0
+        Enc.Checked = (A And FileAttributes.Encrypted) <> 0
+    End Sub
+
     Private Sub OpenFolder()
         Me.Cursor = Cursors.WaitCursor
         ' Column 1 of the selected row is taken as the path. There must be a selected row that has

@@ -418,6 +418,104 @@ Partial Public Class fMain
 		
 	End Sub
 	
+	Public Sub LoadFileTypes()
+		
+		Cursor = System.Windows.Forms.Cursors.WaitCursor
+		ListW.Visible = True
+		ProBar.Value = 0
+		
+		ListW.Items.Clear()
+		ListW.Columns.Clear()
+		
+		With ListW.Columns
+			.Add("Extension", 120, HorizontalAlignment.Left)
+			.Add("File Type", 250, HorizontalAlignment.Left)
+			.Add("Content Type", 200, HorizontalAlignment.Left)
+		End With
+		
+		' Each extension key (".txt") names its file type key ("txtfile") in its default value;
+		' that key's default value is the description shown.
+		Dim CN As String() = Registry.ClassesRoot.GetSubKeyNames
+		ProBar.Maximum = CN.Length
+		Dim Reg1, Reg2 As RegistryKey
+		Dim CNV, FT As String
+		
+		For Each CNV In CN
+			
+			ProBar.Value += 1
+			If CNV.StartsWith(".") Then
+				Reg1 = Registry.ClassesRoot.OpenSubKey(CNV)
+				FT = CStr(Reg1.GetValue("", ""))
+				Reg2 = Registry.ClassesRoot.OpenSubKey(FT)
+				If Not Reg2 Is Nothing Then FT = CStr(Reg2.GetValue("", FT))
+				LWL = ListW.Items.Add(CNV, 35)
+				LWL.SubItems.Add(FT)
+				LWL.SubItems.Add(CStr(Reg1.GetValue("Content Type", "")))
+			End If
+			
+		Next
+		
+		ProBar.Value = ProBar.Maximum
+		Cursor = System.Windows.Forms.Cursors.Default
+		
+	End Sub
+	
+	Public Sub RefresfTheProgramList()
+		
+		Cursor = System.Windows.Forms.Cursors.WaitCursor
+		ListW.Visible = True
+		ProBar.Value = 0
+		
+		ListW.Items.Clear()
+		ListW.Columns.Clear()
+		
+		With ListW.Columns
+			.Add("Program", 280, HorizontalAlignment.Left)
+			.Add("Version", 100, HorizontalAlignment.Left)
+			.Add("Publisher", 200, HorizontalAlignment.Left)
+			.Add("Uninstall Command", 400, HorizontalAlignment.Left)
+		End With
+		
+		Dim Reg As RegistryKey = Registry.LocalMachine.OpenSubKey("SOFTWARE\Microsoft\Windows\CurrentVersion\Uninstall")
+		Dim Reg1 As RegistryKey
+		Dim CN As String() = Reg.GetSubKeyNames
+		ProBar.Maximum = CN.Length
+		Dim CNV As String
+		
+		For Each CNV In CN
+			
+			ProBar.Value += 1
+			Reg1 = Reg.OpenSubKey(CNV)
+			' Only the keys with a DisplayName are programs that Add/Remove lists.
+			If CStr(Reg1.GetValue("DisplayName", "")) <> "" Then
+				LWL = ListW.Items.Add(CStr(Reg1.GetValue("DisplayName", "")), 55)
+				LWL.SubItems.Add(CStr(Reg1.GetValue("DisplayVersion", "")))
+				LWL.SubItems.Add(CStr(Reg1.GetValue("Publisher", "")))
+				LWL.SubItems.Add(CStr(Reg1.GetValue("UninstallString", "")))
+			End If
+			
+		Next
+		
+		ProBar.Value = ProBar.Maximum
+		Cursor = System.Windows.Forms.Cursors.Default
+		
+	End Sub
+	
+	Private Sub AddRemoveStart()
+		
+		Try
+			' Runs the selected program's UninstallString (column 3) and waits for it, so that the
+			' list reloaded afterwards shows the change.
+			Shell(ListW.SelectedItems(0).SubItems(3).Text, AppWinStyle.NormalFocus, True)
+		Catch ex As Exception
+			ProBar.Value = ProBar.Maximum
+			MsgBox(ex.Message, 16, "Critical Error")
+		End Try
+		
+		ProBar.Value = ProBar.Maximum
+		
+	End Sub
+	
 	Public Sub HardSys()
 		
 		BIOSMana()
@@ -545,11 +643,10 @@ Partial Public Class fMain
 			
 			Dim Tick As Long = Environment.TickCount
 			
-			Dim P As Process = Process.GetProcessById(0)
-			
-			CPUC = P.TotalProcessorTime.TotalMilliseconds.ToString
-			' Process 0 is the System Idle Process, so CPUC - CPUB is idle time since the last
-			' pass. With FMS = 1000 and 700 ms idle, usage is 100 - 700 * 1 / 10 = 30. Results
+			' Linux has no System Idle Process (0): the idle time is the second field of /proc/uptime,
+			' in seconds summed over the processors, here per processor in milliseconds.
+			CPUC = Val(IO.File.ReadAllText("/proc/uptime").Split(" "c)(1)) * 1000 / Environment.ProcessorCount
+			' CPUC - CPUB is idle time since the last pass. With FMS = 1000 and 700 ms idle, usage is 100 - 700 * 1 / 10 = 30. Results
 			' below zero are clamped to 0. FMS must be a nonzero sample period in milliseconds.
 			If 100 - ((CPUC - CPUB) * (1000 / FMS) / 10) < 0 Then
 				CPUU = 0
@@ -559,8 +656,6 @@ Partial Public Class fMain
 			' Keeps this sample for the next pass's difference; the status line depends on CPUB
 			' persisting across iterations.
 			CPUB = CPUC
-			
-			P.Dispose()
 			
 			Dim MC As New ManagementClass("Win32_OperatingSystem")
 			Dim MOC As ManagementObjectCollection = MC.GetInstances

@@ -24,10 +24,12 @@ Partial Public Class fMain
         UsageCMC.Start()
 
         sysDir = Environment.SystemDirectory
+        ' Mono has no system directory: the folder that SystemDrive names stands for the system drive ("/" when unset).
+        If sysDir = "" Then sysDir = Environment.GetEnvironmentVariable("SystemDrive") & "/"
 
         Dim MainD As New DirectoryInfo(sysDir)
 
-        MainDisk = MainD.Root.ToString
+        MainDisk = If(Environment.SystemDirectory = "", MainD.FullName, MainD.Root.ToString)
 
         OSPlatform = Environment.OSVersion.Platform.ToString
 
@@ -87,6 +89,9 @@ Partial Public Class fMain
         UsageCMC.Abort()
         End
     End Sub
+
+    ' lpdwFlags receives the connection flags: 1 modem, 2 LAN, 4 proxy, &H10 RAS installed.
+    Private Declare Function InternetGetConnectedState Lib "wininet.dll" (ByRef lpdwFlags As Integer, ByVal dwReserved As Integer) As Boolean
 
     Private Function LanConnection() As Boolean
         Dim dwFlags As Integer

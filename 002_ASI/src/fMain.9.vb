@@ -677,7 +677,7 @@ Partial Public Class fMain
                     ProBar.Value += 1
 
                     ' The row text is the running number, and each row uses image index 65.
-                    LWL = ListW.Items.Add(i, 65)
+                    LWL = ListW.Items.Add(CStr(i), 65)
                     i += 1
 
                     LWL.SubItems.Add(MO("MonitorType"))

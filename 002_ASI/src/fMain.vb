@@ -6,6 +6,72 @@ Partial Public Class fMain
 
 #Region " Windows Form Designer generated code "
 
+    Public Sub New()
+        MyBase.New()
+
+        'This call is required by the Windows Form Designer.
+        InitializeComponent()
+
+        'The status bar thread and its period in milliseconds.
+        FMS = 1000
+        UsageCMC = New System.Threading.Thread(AddressOf Usage)
+    End Sub
+
+    'Required by the Windows Form Designer
+    Private components As System.ComponentModel.IContainer
+
+    Friend WithEvents MainMenu As System.Windows.Forms.MainMenu
+    Friend WithEvents ItemFile As System.Windows.Forms.MenuItem
+    Friend WithEvents ItemExit As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItem1 As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItem12 As System.Windows.Forms.MenuItem
+    Friend WithEvents ImageList As System.Windows.Forms.ImageList
+    Friend WithEvents LaImL As System.Windows.Forms.ImageList
+    Friend WithEvents ConMenu1 As System.Windows.Forms.ContextMenu
+    Friend WithEvents But1 As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItem3 As System.Windows.Forms.MenuItem
+    Friend WithEvents Non1 As System.Windows.Forms.MenuItem
+    Friend WithEvents But2 As System.Windows.Forms.MenuItem
+    Friend WithEvents But3 As System.Windows.Forms.MenuItem
+    Friend WithEvents But4 As System.Windows.Forms.MenuItem
+    Friend WithEvents But5 As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItem6 As System.Windows.Forms.MenuItem
+    Friend WithEvents Sett1 As System.Windows.Forms.MenuItem
+    Friend WithEvents Sett2 As System.Windows.Forms.MenuItem
+    Friend WithEvents Sett3 As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItem7 As System.Windows.Forms.MenuItem
+    Friend WithEvents RefBut1 As System.Windows.Forms.MenuItem
+    Friend WithEvents UniConMenu As System.Windows.Forms.ContextMenu
+    Friend WithEvents ConMenu2 As System.Windows.Forms.ContextMenu
+    Friend WithEvents MenuItem2 As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItem4 As System.Windows.Forms.MenuItem
+    Friend WithEvents SeSt1 As System.Windows.Forms.MenuItem
+    Friend WithEvents SeSt2 As System.Windows.Forms.MenuItem
+    Friend WithEvents SeSt3 As System.Windows.Forms.MenuItem
+    Friend WithEvents SeSt4 As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItem8 As System.Windows.Forms.MenuItem
+    Friend WithEvents RefBut2 As System.Windows.Forms.MenuItem
+    Friend WithEvents ConMenu3 As System.Windows.Forms.ContextMenu
+    Friend WithEvents MenuItem13 As System.Windows.Forms.MenuItem
+    Friend WithEvents Nor As System.Windows.Forms.MenuItem
+    Friend WithEvents ReOn As System.Windows.Forms.MenuItem
+    Friend WithEvents Hidd As System.Windows.Forms.MenuItem
+    Friend WithEvents Sys As System.Windows.Forms.MenuItem
+    Friend WithEvents Dev As System.Windows.Forms.MenuItem
+    Friend WithEvents Offl As System.Windows.Forms.MenuItem
+    Friend WithEvents Temff As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItem14 As System.Windows.Forms.MenuItem
+    Friend WithEvents Comp As System.Windows.Forms.MenuItem
+    Friend WithEvents Enc As System.Windows.Forms.MenuItem
+    Friend WithEvents UniConMenuX As System.Windows.Forms.ContextMenu
+    Friend WithEvents SPC2 As System.Windows.Forms.MenuItem
+    Friend WithEvents ConMenu5 As System.Windows.Forms.ContextMenu
+    Friend WithEvents AddBut As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItem11 As System.Windows.Forms.MenuItem
+    Friend WithEvents RefBut As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItem5 As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItem9 As System.Windows.Forms.MenuItem
+
     <System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeComponent()
         Me.components = New System.ComponentModel.Container
         Dim resources As System.Resources.ResourceManager = New System.Resources.ResourceManager(GetType(fMain))
