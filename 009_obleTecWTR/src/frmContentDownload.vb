@@ -61,7 +61,7 @@ Public Class frmContentDownload
             If doGetProperty(5, "uniquedir") Then
                 replaceProperty("downloaddirpath", newUniqueFolder(doGetProperty(5, "destfolder").ToString, "ntWebmirror"))
             Else
-                replaceProperty("downloaddirpath", doGetProperty(5, "destfolder").ToString)
+                replaceProperty("downloaddirpath", doGetProperty(5, "destfolder").ToString.TrimEnd("\"c) & "\")
             End If
         Else
             cStrTempZIPDir = newUniqueFolder(doGetProperty(5, "tempdir").ToString, "ntWebmirror")
@@ -94,6 +94,8 @@ Public Class frmContentDownload
         If cBlnClosing Then Exit Sub
 
         If cAltContentToDownload.Count = 0 Then
+            ' The archive is written once the queue is empty, also when the last item failed.
+            If doGetProperty(5, "destination").ToString <> "folder" Then createZipFile(doGetProperty(5, "destzip").ToString)
             globals.gWPrPlayer.fromBuffer(getBufferFromResource("obleTec.WTR.paper tear.wav"))
             proTotalProgress.Value = proTotalProgress.Maximum
             ' The last item has no successor to fold its time in, so it is added here, once, when
@@ -164,6 +166,7 @@ Public Class frmContentDownload
             End If
 
             .userAgent = doGetProperty(5, "useragent").ToString
+            .bufferSize = CInt(doGetProperty(5, "buffersize"))
 
             ' A new GUID tags every start. The handlers here ignore the tag.
             If iStart = True Then cHDrDownloader.start(System.Guid.NewGuid().ToString)
@@ -236,11 +239,6 @@ Public Class frmContentDownload
             Try
                 System.IO.File.Move(iFileName, fileToDownload)
                 cAltContentDownloaded.Add(fileToDownload)
-                ' The archive is written only when the item just stored was the last one in the
-                ' queue.
-                If cAltContentToDownload.Count = 0 Then
-                    createZipFile(doGetProperty(5, "destzip").ToString)
-                End If
             Catch ex As Exception
 
             End Try
@@ -354,6 +352,8 @@ Public Class frmContentDownload
     End Function
 
     Private Sub cHDrDownloader_downloadProgress(ByVal oDownloadTag As Object, ByVal oPosition As Long, ByVal oLength As Long) Handles cHDrDownloader.downloadProgress
+        ' The downloader raises this on its own thread: the controls are updated on the UI thread.
+        If InvokeRequired Then Invoke(New httpDownloader.downloadProgressEventHandler(AddressOf cHDrDownloader_downloadProgress), oDownloadTag, oPosition, oLength) : Exit Sub
 
         If cBlnClosing Then Exit Sub
 
@@ -371,6 +371,7 @@ Public Class frmContentDownload
     End Sub
 
     Private Sub cHDrDownloader_downloadError(ByVal oDownloadTag As Object, ByVal oException As System.Exception) Handles cHDrDownloader.downloadError
+        If InvokeRequired Then Invoke(New httpDownloader.downloadErrorEventHandler(AddressOf cHDrDownloader_downloadError), oDownloadTag, oException) : Exit Sub
 
         If cBlnClosing Then Exit Sub
 
@@ -385,6 +386,7 @@ Public Class frmContentDownload
     End Sub
 
     Private Sub cHDrDownloader_downloadEllapsed(ByVal oDownloadTag As Object, ByVal oTime As Integer, ByVal oSpeed As Integer) Handles cHDrDownloader.downloadEllapsed
+        If InvokeRequired Then Invoke(New httpDownloader.downloadEllapsedEventHandler(AddressOf cHDrDownloader_downloadEllapsed), oDownloadTag, oTime, oSpeed) : Exit Sub
 
         If cBlnClosing Then Exit Sub
 
@@ -395,6 +397,7 @@ Public Class frmContentDownload
     End Sub
 
     Private Sub cHDrDownloader_downloadComplete(ByVal oDownloadTag As Object, ByVal oFileName As String) Handles cHDrDownloader.downloadComplete
+        If InvokeRequired Then Invoke(New httpDownloader.downloadCompleteEventHandler(AddressOf cHDrDownloader_downloadComplete), oDownloadTag, oFileName) : Exit Sub
 
         If cBlnClosing Then Exit Sub
 
@@ -411,9 +414,8 @@ Public Class frmContentDownload
         replaceStatIfHigher("longestcontenttime", CInt(lblCurETime.Text))
         replaceStatIfHigher("largestcontentfilesize", (New System.IO.FileInfo(oFileName).Length))
 
-        ' The file is stored before downloadNext runs. storeFile checks for an empty queue to
-        ' decide when to build the ZIP, and downloadNext reads the stored count for the progress
-        ' bar.
+        ' The file is stored before downloadNext runs, which builds the ZIP once the queue is
+        ' empty and reads the stored count for the progress bar.
         storeFile(cHDrDownloader.downloadURI, oFileName)
 
         downloadNext()
@@ -421,6 +423,7 @@ Public Class frmContentDownload
     End Sub
 
     Private Sub cHDrDownloader_downloadCancelled(ByVal oDownloadTag As Object) Handles cHDrDownloader.downloadCancelled
+        If InvokeRequired Then Invoke(New httpDownloader.downloadCancelledEventHandler(AddressOf cHDrDownloader_downloadCancelled), oDownloadTag) : Exit Sub
 
         If cBlnClosing Then Exit Sub
 

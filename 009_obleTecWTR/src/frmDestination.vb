@@ -274,7 +274,7 @@ Public Class frmDestination
 
         ' Always starts empty. OnPanelSelected fills it from step 1's "uri" property.
         properties.Add("referer", String.Empty)
-        properties.Add("useragent", gINIConfig.GetString("usersettings", "contentuseragent ", "Mozilla/4.0 (compatible; MSIE 6.0; Windows NT 5.1; .NET CLR 1.0.3705)"))
+        properties.Add("useragent", gINIConfig.GetString("usersettings", "contentuseragent", "Mozilla/4.0 (compatible; MSIE 6.0; Windows NT 5.1; .NET CLR 1.0.3705)"))
         ' Falls back to 512 when the INI file has no value.
         properties.Add("buffersize", gINIConfig.GetInteger("usersettings", "contentbuffersize", 512))
 

@@ -134,6 +134,7 @@ Public Class frmRootDownload
             ' even when empty.
             If Me.doGetProperty(1, "referer").ToString.Length > 0 Then .referer = Me.doGetProperty(1, "referer").ToString
             .userAgent = Me.doGetProperty(1, "useragent").ToString
+            .bufferSize = CInt(Me.doGetProperty(1, "buffersize"))
 
             ' Each start gets a fresh GUID as its tag.
             If iStart = True Then cHDrDownloader.start(System.Guid.NewGuid.ToString)
@@ -147,6 +148,8 @@ Public Class frmRootDownload
 #Region " Download events "
 
     Private Sub cHDrDownloader_downloadProgress(ByVal oDownloadTag As Object, ByVal oPosition As Long, ByVal oLength As Long) Handles cHDrDownloader.downloadProgress
+        ' The downloader raises this on its own thread: the controls are updated on the UI thread.
+        If InvokeRequired Then Invoke(New httpDownloader.downloadProgressEventHandler(AddressOf cHDrDownloader_downloadProgress), oDownloadTag, oPosition, oLength) : Exit Sub
 
         ' Update progress information on screen.
         lnkStatus.Text = "Downloading..."
@@ -165,6 +168,7 @@ Public Class frmRootDownload
     End Sub
 
     Private Sub cHDrDownloader_downloadError(ByVal oDownloadTag As Object, ByVal oException As System.Exception) Handles cHDrDownloader.downloadError
+        If InvokeRequired Then Invoke(New httpDownloader.downloadErrorEventHandler(AddressOf cHDrDownloader_downloadError), oDownloadTag, oException) : Exit Sub
 
         ' Report error in label.
         lnkStatus.Text = "Error"
@@ -178,6 +182,7 @@ Public Class frmRootDownload
     End Sub
 
     Private Sub cHDrDownloader_downloadEllapsed(ByVal oDownloadTag As Object, ByVal oTime As Integer, ByVal oSpeed As Integer) Handles cHDrDownloader.downloadEllapsed
+        If InvokeRequired Then Invoke(New httpDownloader.downloadEllapsedEventHandler(AddressOf cHDrDownloader_downloadEllapsed), oDownloadTag, oTime, oSpeed) : Exit Sub
 
         lblETime.Text = oTime.ToString
         lblSpeed.Text = oSpeed.ToString
@@ -187,6 +192,7 @@ Public Class frmRootDownload
     End Sub
 
     Private Sub cHDrDownloader_downloadComplete(ByVal oDownloadTag As Object, ByVal oFileName As String) Handles cHDrDownloader.downloadComplete
+        If InvokeRequired Then Invoke(New httpDownloader.downloadCompleteEventHandler(AddressOf cHDrDownloader_downloadComplete), oDownloadTag, oFileName) : Exit Sub
 
         lnkStatus.Text = "Download complete."
         butCancel.Enabled = False
@@ -207,6 +213,7 @@ Public Class frmRootDownload
     End Sub
 
     Private Sub cHDrDownloader_downloadCancelled(ByVal oDownloadTag As Object) Handles cHDrDownloader.downloadCancelled
+        If InvokeRequired Then Invoke(New httpDownloader.downloadCancelledEventHandler(AddressOf cHDrDownloader_downloadCancelled), oDownloadTag) : Exit Sub
 
         ' Report error in label.
         lnkStatus.Text = "Download cancelled."

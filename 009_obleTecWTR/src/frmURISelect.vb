@@ -52,7 +52,7 @@ Public Class frmURISelect
             replaceProperty("tempdir", IOUtility.userTempPath)
         End If
         properties.Add("referer", gINIConfig.GetString("usersettings", "rootreferer", String.Empty))
-        properties.Add("useragent", gINIConfig.GetString("usersettings", "rootuseragent ", "Mozilla/4.0 (compatible; MSIE 6.0; Windows NT 5.1; .NET CLR 1.0.3705)"))
+        properties.Add("useragent", gINIConfig.GetString("usersettings", "rootuseragent", "Mozilla/4.0 (compatible; MSIE 6.0; Windows NT 5.1; .NET CLR 1.0.3705)"))
         properties.Add("buffersize", gINIConfig.GetInteger("usersettings", "rootbuffersize", 512))
     End Sub
 
