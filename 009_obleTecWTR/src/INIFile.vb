@@ -186,6 +186,49 @@ Public Class INIFile
 
     End Sub
 
+    ' Sets or retrieves the filename of the INI file
+    Public Property IniPath() As String
+        Get
+            Return cStrFileName
+        End Get
+        Set(ByVal value As String)
+            cStrFileName = value
+        End Set
+    End Property
+
+    Public Function GetAllSections() As Collection
+
+        ' With no section, the API returns every section name, each ended by a null character
+        Return splitNameList(GetString(Nothing, Nothing, String.Empty))
+
+    End Function
+
+    Public Function GetSectionValue(ByVal Section As String) As Collection
+
+        ' With no key, the API returns the key names of the section in file order
+        Return splitNameList(GetString(Section, Nothing, String.Empty))
+
+    End Function
+
+    Public Function GetValue(ByVal Section As String, ByVal Key As String) As String
+
+        Return GetString(Section, Key, String.Empty)
+
+    End Function
+
+    Private Shared Function splitNameList(ByVal iList As String) As Collection
+
+        Dim oCollection As New Collection
+        Dim oName As String
+
+        ' The list is read through GetString, so it is cut at 255 characters like any value
+        For Each oName In iList.Split(Chr(0))
+            If oName.Length > 0 Then oCollection.Add(oName)
+        Next
+        Return oCollection
+
+    End Function
+
     Public Shared Function fromFile(ByVal iFileName As String) As INIFile
 
         ' Returns Nothing for a missing file, so callers must check the result before use.
