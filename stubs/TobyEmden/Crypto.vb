@@ -67,7 +67,7 @@ Namespace TobyEmden.Security.Encryption
 
         Public Shared Function DecryptString() As Boolean
             Try
-                Content = System.Text.Encoding.UTF8.GetString(Decrypt(FromText(Content)))
+                Content = System.Text.Encoding.UTF8.GetString(Decrypt(Content))
                 Return True
             Catch ex As Exception
                 Return Failed(ex)
@@ -85,7 +85,7 @@ Namespace TobyEmden.Security.Encryption
 
         Public Shared Function DecryptFile(ByVal inputFile As String, ByVal outputFile As String) As Boolean
             Try
-                File.WriteAllBytes(outputFile, Decrypt(FromText(File.ReadAllText(inputFile))))
+                File.WriteAllBytes(outputFile, Decrypt(File.ReadAllText(inputFile)))
                 Return True
             Catch ex As Exception
                 Return Failed(ex)
@@ -133,14 +133,15 @@ Namespace TobyEmden.Security.Encryption
             End Using
         End Function
 
-        Private Shared Function Decrypt(ByVal data As Byte()) As Byte()
+        Private Shared Function Decrypt(ByVal text As String) As Byte()
             If IsHashAlgorithm Then Throw New CryptographicException("Cannot decipher a one-way hash")
             Select Case EncryptionAlgorithm
-                Case Algorithm.Base64 : Return data
+                Case Algorithm.Base64 : Return FromText(text)
                 Case Algorithm.RNG : Throw New CryptographicException("Random data cannot be decrypted")
                 Case Algorithm.DSA : Throw New CryptographicException("DSA signs data: it cannot encrypt or decrypt")
-                Case Algorithm.RSA : Return RsaBlocks(data, False)
             End Select
+            Dim data As Byte() = FromText(text)
+            If EncryptionAlgorithm = Algorithm.RSA Then Return RsaBlocks(data, False)
             If data.Length < 12 Then Throw New CryptographicException("The encrypted data is too short")
             Dim check As Byte() = Nothing
             Using cipher As SymmetricAlgorithm = NewCipher(Slice(data, 0, 8), check)

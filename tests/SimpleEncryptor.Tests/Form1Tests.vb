@@ -112,6 +112,7 @@ Public Class Form1Tests
     <Test>
     Public Sub DsaAndRngCannotDecrypt()
         Assert.That(Execute(8, True, True, "k", "abc"), Does.Contain("DSA"))
+        Assert.That(Execute(8, False, True, "k", "not hex"), Does.Contain("DSA"))
         Dim random As String = Execute(10, True, True, "k", "abcdef")
         Assert.That(random, Does.Match("^[0-9a-f]{12}$"))
         Assert.That(Execute(10, True, True, "k", "abcdef"), [Is].Not.EqualTo(random))
