@@ -31,7 +31,7 @@ Public Class IOUtility
 
         ' Returns the executable's folder without a trailing backslash; callers append "\"
         ' themselves.
-        Return Application.ExecutablePath.Substring(0, Application.ExecutablePath.LastIndexOf("\"))
+        Return Application.ExecutablePath.Substring(0, Application.ExecutablePath.LastIndexOf(IO.Path.DirectorySeparatorChar))
 
     End Function
 

@@ -9,6 +9,8 @@ Public Class frmComments
 
         ' Add any initialization after the InitializeComponent() call.
         setupComments()
+        ' The scroll timer's ticks move the label, so they run on the form's thread.
+        cTimComments.SynchronizingObject = Me
     End Sub
 
     Private Sub setupComments()

@@ -11,6 +11,8 @@ Public Class frmMain
 
         'Add any initialization after the InitializeComponent() call
         setupXpBalloonTips()
+        ' The flash timer's ticks change the Next button, so they run on the form's thread.
+        cTimNextFlash.SynchronizingObject = Me
 
     End Sub
 

@@ -96,11 +96,14 @@ Partial Public Class frmRegexSelect
     End Sub
 
     Private Sub cHDrDownloader_downloadError(ByVal oDownloadTag As Object, ByVal oException As System.Exception) Handles cHDrDownloader.downloadError
+        ' The downloader raises its events on its own thread: the form is used on the UI thread.
+        If InvokeRequired Then Invoke(New httpDownloader.downloadErrorEventHandler(AddressOf cHDrDownloader_downloadError), oDownloadTag, oException) : Exit Sub
         Call MessageBox.Show("There was an error while attempting to download the latest regular expressions.", "WebMirror - Regular expressions update", MessageBoxButtons.OK, MessageBoxIcon.Error)
         Call Me.Close()
     End Sub
 
     Private Sub cHDrDownloader_downloadComplete(ByVal oDownloadTag As Object, ByVal oFileName As String) Handles cHDrDownloader.downloadComplete
+        If InvokeRequired Then Invoke(New httpDownloader.downloadCompleteEventHandler(AddressOf cHDrDownloader_downloadComplete), oDownloadTag, oFileName) : Exit Sub
         ' Downloaded entries are merged into the list only. They reach the saved file when OK is
         ' clicked.
         Call loadRegexes(oFileName)
@@ -113,6 +116,11 @@ Partial Public Class frmRegexSelect
         With cHDrDownloader
             .downloadURI = New Uri("http://www.author-site.example")
             .fileName = IOUtility.newTemporaryFile(IOUtility.userTempPath(), "regexup", False, "tmp")
+            ' The proxy of the root download's settings serves this fetch too.
+            If gINIConfig.GetString("usersettings", "rootproxy", "False") = "True" Then
+                .useProxy = True
+                .proxyServer = If(gINIConfig.GetString("usersettings", "rootproxyenv", "True") = "True", Net.WebProxy.GetDefaultProxy, New Net.WebProxy(gINIConfig.GetString("usersettings", "rootproxyadd", String.Empty)))
+            End If
             Call .start(Nothing)
         End With
         ' The button stays disabled until a download succeeds, so only one download runs at a

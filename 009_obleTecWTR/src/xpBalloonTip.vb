@@ -361,6 +361,7 @@ Public Class xpBalloonTip
         ' Create the window class and associate settings
         With cpParams
             .ClassName = TOOLTIPS_CLASS
+            .Caption = String.Empty
             .Style = (WS_POPUP Or TTS_NOPREFIX Or TTS_ALWAYSTIP Or _
                                     TTS_BALLOON Or TTS_CLOSE)
         End With
@@ -414,7 +415,7 @@ Public Class xpBalloonTip
         SetWindowPos(cNWwTipMessages.Handle, HWND_TOPMOST, 0, 0, 0, 0, SWP_NOMOVE Or SWP_NOSIZE Or SWP_NOACTIVATE)
 
         pTooltipInfo = Marshal.AllocHGlobal(Marshal.SizeOf(cTIoInfo))
-        Marshal.StructureToPtr(cTIoInfo, pTooltipInfo, True)
+        Marshal.StructureToPtr(cTIoInfo, pTooltipInfo, False)
 
         'Add the tooltip to the message pump
         SendMessage(cNWwTipMessages.Handle, TTM_ADDTOOL, 0, pTooltipInfo)
@@ -524,7 +525,7 @@ Public Class xpBalloonTip
         iLngInfo = Marshal.AllocHGlobal(Marshal.SizeOf(cTIoInfo))
 
         ' Convert the structure to a pointer.
-        Marshal.StructureToPtr(cTIoInfo, iLngInfo, True)
+        Marshal.StructureToPtr(cTIoInfo, iLngInfo, False)
 
         setToolTipBackColor()
         setToolTipTextColor()
