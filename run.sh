@@ -22,8 +22,8 @@ export STANDIN_HOST=${STANDIN_HOST:-$scratch/host.xml}
 export MONO_REGISTRY_PATH=${MONO_REGISTRY_PATH:-$scratch/registry}
 export MONO_EVENTLOG_TYPE=${MONO_EVENTLOG_TYPE:-local:$scratch/eventlog}
 export MONO_IOMAP=all
-# Mono keeps HKCU in $HOME/.mono/registry/CurrentUser, not under MONO_REGISTRY_PATH: 003 runs with a home whose store is that one.
-if [ "$part" = 003 ]; then mkdir -p "$scratch/home/.mono"; ln -s "$MONO_REGISTRY_PATH" "$scratch/home/.mono/registry"; export XAUTHORITY=${XAUTHORITY:-$HOME/.Xauthority} HOME=$scratch/home; fi
+# Mono keeps HKCU in $HOME/.mono/registry/CurrentUser, not under MONO_REGISTRY_PATH: the program runs with a home whose store is that one.
+mkdir -p "$scratch/home/.mono"; ln -s "$MONO_REGISTRY_PATH" "$scratch/home/.mono/registry"; export XAUTHORITY=${XAUTHORITY:-$HOME/.Xauthority} HOME=$scratch/home
 echo "host state: $scratch" >&2
 if [ -z "${DISPLAY:-}" ]; then exec xvfb-run -a mono "$top/$exe" "$@"; fi
 exec mono "$top/$exe" "$@"
