@@ -9,8 +9,8 @@ Public Class folderBrowser
     Inherits Windows.Forms.Design.FolderNameEditor
 
     ''' <summary>
-    ''' Values pass to the framework style enum by number, so each must equal the framework member
-    ''' of the same name. They are single bits and can be combined with Or.
+    ''' Single bits that can be combined with Or. The Windows Forms folder browser takes no style,
+    ''' so the value is kept but not passed on.
     ''' </summary>
     Enum folderBrowserStyle
         BrowseForComputer = 4096
@@ -22,7 +22,7 @@ Public Class folderBrowser
         ShowTextBox = 16
     End Enum
     ''' <summary>
-    ''' Cast by number to the framework folder enum, so these values must match it.
+    ''' Cast by number to Environment.SpecialFolder, so these values must match it.
     ''' </summary>
     Enum folderBrowserLocation
         Desktop = 0
@@ -39,7 +39,8 @@ Public Class folderBrowser
         Templates = 21
     End Enum
 
-    Private cFBRBrowser As New System.Windows.Forms.Design.FolderNameEditor.FolderBrowser
+    ' Mono's System.Design folder browser is not implemented: the Windows Forms one is shown.
+    Private cFBRBrowser As New System.Windows.Forms.FolderBrowserDialog
     Private cFBSStyle As folderBrowserStyle
     Private cFBLStartLocation As folderBrowserLocation
     Private cStrDescription As String
@@ -76,15 +77,14 @@ Public Class folderBrowser
     End Property
     Public Function showDialog() As DialogResult
         With cFBRBrowser
-            .StartLocation = CType(startLocation, System.Windows.Forms.Design.FolderNameEditor.FolderBrowserFolder)
-            .Style = CType(style, System.Windows.Forms.Design.FolderNameEditor.FolderBrowserStyles)
+            .RootFolder = CType(startLocation, Environment.SpecialFolder)
             .Description = description
         End With
 
         ' DirectoryPath is refreshed even when the user cancels, so check the returned result
         ' before using the path.
         showDialog = cFBRBrowser.ShowDialog
-        cStrPath = cFBRBrowser.DirectoryPath
+        cStrPath = cFBRBrowser.SelectedPath
     End Function
 
 End Class

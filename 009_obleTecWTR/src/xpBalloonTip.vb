@@ -566,9 +566,10 @@ Public Class xpBalloonTip
 
         display(0)
 
-        ' Destroys the window. 
+        ' Lets go of the window, which stays hidden. Mono's WinForms cannot destroy a window that
+        ' no control owns (DestroyHandle throws InvalidCastException there).
         ' NOTE: Also need this in the Form's dispose method
-        cNWwTipMessages.DestroyHandle()
+        cNWwTipMessages.ReleaseHandle()
 
     End Sub
     ''' <summary>
