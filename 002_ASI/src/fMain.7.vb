@@ -546,7 +546,7 @@ Partial Public Class fMain
 			Shell(MainDisk & "\WINDOWS\system32\control.exe hdwwiz.cpl", AppWinStyle.MinimizedFocus)
 		Catch ex As Exception
 			ProBar.Value = ProBar.Maximum
-			MsgBox(ex, 16, "Critical Error")
+			MsgBox(ex.ToString, 16, "Critical Error")
 		End Try
 		
 		ProBar.Value = ProBar.Maximum

@@ -15,6 +15,7 @@ Partial Public Class fMain
         'The status bar thread and its period in milliseconds.
         FMS = 1000
         UsageCMC = New System.Threading.Thread(AddressOf Usage)
+        UsageCMC.IsBackground = True
     End Sub
 
     'Required by the Windows Form Designer
