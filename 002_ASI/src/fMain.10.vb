@@ -197,10 +197,10 @@ Partial Public Class fMain
         LWL = ListW.Items.Add("Free Physical Memory", 95)
         ' FormatNumber with -1 uses the regional default for decimals, e.g. 8388608 gives
         ' 8,388,608.00 under en-US.
-        LWL.SubItems.Add(FormatNumber(WMIObj.Current.Properties.Item("FreePhysicalMemory").Value.ToString, -1) & " MB")
+        LWL.SubItems.Add(FormatNumber(WMIObj.Current.Properties.Item("FreePhysicalMemory").Value.ToString, -1) & " KB")
         ProBar.Value += 1
         LWL = ListW.Items.Add("Total Visible Memory Size", 95)
-        LWL.SubItems.Add(FormatNumber(WMIObj.Current.Properties.Item("TotalVisibleMemorySize").Value.ToString, -1) & " MB")
+        LWL.SubItems.Add(FormatNumber(WMIObj.Current.Properties.Item("TotalVisibleMemorySize").Value.ToString, -1) & " KB")
         ProBar.Value += 1
     End Sub
 

@@ -39,7 +39,7 @@ Partial Public Class fMain
         P4.Checked = False
         P5.Checked = False
         P6.Checked = False
-        NewPriority(ProcessPriorityClass.RealTime)
+        NewPriority(ProcessPriorityClass.High)
     End Sub
 
     Private Sub P3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles P3.Click
@@ -59,7 +59,7 @@ Partial Public Class fMain
         P4.Checked = True
         P5.Checked = False
         P6.Checked = False
-        NewPriority(ProcessPriorityClass.RealTime)
+        NewPriority(ProcessPriorityClass.Normal)
     End Sub
 
     Private Sub P5_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles P5.Click
@@ -69,7 +69,7 @@ Partial Public Class fMain
         P4.Checked = False
         P5.Checked = True
         P6.Checked = False
-        NewPriority(ProcessPriorityClass.RealTime)
+        NewPriority(ProcessPriorityClass.BelowNormal)
     End Sub
 
     Private Sub P6_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles P6.Click
@@ -79,7 +79,7 @@ Partial Public Class fMain
         P4.Checked = False
         P5.Checked = False
         P6.Checked = True
-        NewPriority(ProcessPriorityClass.RealTime)
+        NewPriority(ProcessPriorityClass.Idle)
     End Sub
 
     ''' <summary>

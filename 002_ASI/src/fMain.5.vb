@@ -555,7 +555,7 @@ Partial Public Class fMain
             LWL.SubItems.Add(CStr(CurProcess.Responding))
             LWL.SubItems.Add(CStr(CurProcess.StartTime))
 
-            IntMem = CInt(CurProcess.WorkingSet)
+            IntMem = CInt(CurProcess.WorkingSet \ 1024)
             StrMem = CStr(IntMem) & " K"
             LWL.SubItems.Add(StrMem)
             ' This ID column is what the process actions read back as the Colection key.

@@ -142,7 +142,7 @@ Partial Public Class fMain
 			RK.SetValue(NI.Name, NI.FullName)
 		Catch ex As Exception
 			Cursor = System.Windows.Forms.Cursors.Default
-			MsgBox(ex, 16, "Critical Error")
+			MsgBox(ex.ToString, 16, "Critical Error")
 		End Try
 		
 		StartUp()
@@ -177,7 +177,7 @@ Partial Public Class fMain
 				RK.DeleteValue(name)
 			Catch ex As Exception
 				Cursor = System.Windows.Forms.Cursors.Default
-				MsgBox(ex, 16, "Critical Error")
+				MsgBox(ex.ToString, 16, "Critical Error")
 			End Try
 			
 			' Reloads the list so the deleted entry disappears before the key is closed.
@@ -350,7 +350,7 @@ Partial Public Class fMain
 				MsgBox("This Folder is now Shared!", 64, "Making New Share is Completed!")
 			Catch ex As Exception
 				Cursor = System.Windows.Forms.Cursors.Default
-				MsgBox(ex, 16, "Making New Share")
+				MsgBox(ex.ToString, 16, "Making New Share")
 			End Try
 			
 			Cursor = System.Windows.Forms.Cursors.Default

@@ -124,14 +124,16 @@ Partial Public Class fMain
         InternetGetConnectedState(dwFlags, 0)
         Return (dwFlags And RAS_FLAG) <> 0
     End Function
-    Private Function IPFormat(ByVal IP As String) As String
+    Private Function IPFormat(ByVal IP As Object) As String
         Dim i As Integer
         Dim IPEx() As String
         Try
+            ' WMI gives the address lists as string arrays: each address is formatted, joined by ", ".
+            If IsArray(IP) Then Return String.Join(", ", Array.ConvertAll(CType(IP, String()), Function(one) IPFormat(one)))
             IPEx = Split(IP, ".")
-            For i = 0 To IPEx.Length
+            For i = 0 To IPEx.Length - 1
                 IPFormat = IPFormat & CInt(IPEx(i)).ToString("000")
-                IPFormat = IPFormat & "."
+                If i < IPEx.Length - 1 Then IPFormat = IPFormat & "."
             Next
             Return IPFormat
         Catch ex As Exception

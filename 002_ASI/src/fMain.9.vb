@@ -390,7 +390,7 @@ Partial Public Class fMain
                     LWL.SubItems.Add(Convert.ToInt32(MO("Partitions")))
 
                     LWL = ListW.Items.Add("Capabilities", 57)
-                    LWL.SubItems.Add(MO("Capabilities").ToString)
+                    LWL.SubItems.Add(String.Join(", ", CType(MO("Capabilities"), UInt16())))
 
                     LWL = ListW.Items.Add("Bytes Per Sector", 57)
                     LWL.SubItems.Add(MO("BytesPerSector").ToString)
@@ -458,7 +458,7 @@ Partial Public Class fMain
                         LWL.SubItems.Add(MO("Name"))
 
                         LWL = ListW.Items.Add("Capabilities", 58)
-                        LWL.SubItems.Add(MO("Capabilities").ToString)
+                        LWL.SubItems.Add(String.Join(", ", CType(MO("Capabilities"), UInt16())))
 
                         LWL = ListW.Items.Add("Caption", 58)
                         LWL.SubItems.Add(MO("Caption"))
@@ -507,9 +507,6 @@ Partial Public Class fMain
 
                         LWL = ListW.Items.Add("")
                         LWL.SubItems.Add("")
-
-                        ' A failed drive steps the bar here as well.
-                        ProBar.Value += 1
                     End Try
                 Next
 

@@ -196,6 +196,8 @@ Public Class frmMore
         Try
 
             For Each ZW In A.Threads
+                ' Mono on Linux fills the collection with Nothing entries: such a thread has no details to show.
+                If ZW Is Nothing Then Continue For
                 LWL = ListM.Items.Add(CStr(ZW.Id))
                 LWL.SubItems.Add(CStr(ZW.StartTime))
                 LWL.SubItems.Add(ZW.StartAddress.ToString)
