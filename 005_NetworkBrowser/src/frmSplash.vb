@@ -9,12 +9,13 @@ Partial Public Class frmSplash
         InitializeComponent()
 
         'Add any initialization after the InitializeComponent() call
+        ' Set here, not in Load: under Mono a change there recreates the shown window.
+        Me.ShowInTaskbar = False
 
     End Sub
 
     Private Sub frmSplash_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
-            Me.ShowInTaskbar = False
             ' Show then DoEvents lets the splash paint at once, before any work that follows
             ' blocks the message loop.
             Me.Show()

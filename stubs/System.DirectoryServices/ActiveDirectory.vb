@@ -22,8 +22,7 @@ Namespace System.DirectoryServices.ActiveDirectory
         Public Function FindAllDomainControllers() As DomainControllerCollection
             Dim list As New List(Of DomainController)
             For Each m As XmlElement In HostState.DomainMachines(HostState.Load(), m_name)
-                Dim role As String = HostState.Prop(HostState.Objects(m, "Win32_ComputerSystem")(0), "DomainRole")
-                If role = "4" OrElse role = "5" Then list.Add(New DomainController(m.GetAttribute("name")))
+                If HostState.IsDomainController(m) Then list.Add(New DomainController(m.GetAttribute("name")))
             Next
             Return New DomainControllerCollection(list)
         End Function

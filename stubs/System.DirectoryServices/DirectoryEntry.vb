@@ -35,10 +35,10 @@ Namespace System.DirectoryServices
                 Next
             ElseIf SchemaClassName = "Computer" Then
                 For Each u As XmlElement In HostState.Objects(Machine, "Win32_UserAccount")
-                    list.Add(New DirectoryNode("User", HostState.Prop(u, "Name"), Machine))
+                    If HostState.IsOwnAccount(Machine, u) Then list.Add(New DirectoryNode("User", HostState.Prop(u, "Name"), Machine))
                 Next
                 For Each g As XmlElement In HostState.Objects(Machine, "Win32_Group")
-                    list.Add(New DirectoryNode("Group", HostState.Prop(g, "Name"), Machine))
+                    If HostState.IsOwnAccount(Machine, g) Then list.Add(New DirectoryNode("Group", HostState.Prop(g, "Name"), Machine))
                 Next
             End If
             Return list

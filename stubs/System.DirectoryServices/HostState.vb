@@ -1,8 +1,8 @@
 ' Stand-in for the directory (ADSI: WinNT:// and LDAP:// providers, DirectorySearcher, ActiveDirectory.Domain)
 ' of a Windows host, which Mono does not have. Built as System.DirectoryServices so that the parts compile and
 ' run unchanged. It reads the stand-in host state, the XML file named by STANDIN_HOST (empty host without it):
-' a machine's children are its Win32_UserAccount (User) and Win32_Group (Group) objects, a domain's children
-' are the machines whose Win32_ComputerSystem names that Domain (Computer).
+' a machine's children are its own Win32_UserAccount (User) and Win32_Group (Group) objects (IsOwnAccount), a
+' domain's children are the machines whose Win32_ComputerSystem names that Domain (Computer).
 Imports System.Xml
 
 Friend Module HostState
@@ -54,10 +54,30 @@ Friend Module HostState
         Return ""
     End Function
 
-    ''' <summary>The Domain of a machine's Win32_ComputerSystem.</summary>
-    Function DomainOf(ByVal machine As XmlElement) As String
+    ''' <summary>A property of a machine's Win32_ComputerSystem (Domain, DomainRole).</summary>
+    Function SystemProp(ByVal machine As XmlElement, ByVal name As String) As String
         Dim cs As List(Of XmlElement) = Objects(machine, "Win32_ComputerSystem")
-        Return If(cs.Count = 0, "", Prop(cs(0), "Domain"))
+        Return If(cs.Count = 0, "", Prop(cs(0), name))
+    End Function
+
+    Function DomainOf(ByVal machine As XmlElement) As String
+        Return SystemProp(machine, "Domain")
+    End Function
+
+    Function IsDomainController(ByVal machine As XmlElement) As Boolean
+        Dim role As String = SystemProp(machine, "DomainRole")
+        Return role = "4" OrElse role = "5"
+    End Function
+
+    ''' <summary>
+    ''' An account (Win32_UserAccount, Win32_Group) that the machine holds itself: its Domain is the machine, or
+    ''' not given, or on a domain controller the domain. WMI lists the domain's accounts on a member too; WinNT
+    ''' does not.
+    ''' </summary>
+    Function IsOwnAccount(ByVal machine As XmlElement, ByVal account As XmlElement) As Boolean
+        Dim domain As String = Prop(account, "Domain")
+        Return domain = "" OrElse String.Equals(domain, machine.GetAttribute("name"), StringComparison.OrdinalIgnoreCase) _
+            OrElse (IsDomainController(machine) AndAlso SameDomain(domain, DomainOf(machine)))
     End Function
 
     ''' <summary>A DNS name (lab.example) and its first label (LAB, as WinNT names it) are one domain.</summary>
