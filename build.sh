@@ -17,7 +17,7 @@ rm -rf .test-results; mkdir -p .test-results
 passed=0; failed=0; status=0
 for dll in tests/*/bin/Debug/net48/*.Tests.dll; do
   name=$(basename "$dll" .dll)
-  xvfb-run -a mono "$runner" "$dll" --noheader --labels=Off --result=".test-results/$name.xml" || status=1
+  timeout 900 xvfb-run -a mono "$runner" "$dll" --noheader --labels=Off --result=".test-results/$name.xml" || status=1
   xml=".test-results/$name.xml"
   if [ -f "$xml" ]; then
     p=$(grep -m1 -o ' passed="[0-9]*"' "$xml" | tr -dc 0-9); f=$(grep -m1 -o ' failed="[0-9]*"' "$xml" | tr -dc 0-9)
