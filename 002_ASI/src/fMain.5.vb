@@ -430,8 +430,12 @@ Partial Public Class fMain
         Dim PID As String
         Dim PROC As Process
 
+        ' The list also reports a change when its selected row is let go and none is selected.
+        If ListW.SelectedItems.Count = 0 Then Exit Sub
         PID = ListW.SelectedItems(0).SubItems(5).Text
         PROC = CType(Colection.Item(PID), Process)
+        ' A process that has ended since the list was read has no settings to show.
+        If PROC.HasExited Then Exit Sub
 
         ' All ten marks are cleared first, so only the states read below stay checked.
         P1.Checked = False
@@ -549,6 +553,8 @@ Partial Public Class fMain
         ProBar.Maximum = AllProcess.LongLength
         For Each CurProcess In AllProcess
             ProBar.Value += 1
+            ' Mono reads a process's name and times when asked, not with the list: one that has ended since is left out.
+            If CurProcess.HasExited Then Continue For
             Colection.Add(CurProcess, CStr(CurProcess.Id), Nothing, Nothing)
             LWL = ListW.Items.Add(CStr(CurProcess.ProcessName), 54)
             LWL.SubItems.Add(CStr(CurProcess.MainWindowTitle))

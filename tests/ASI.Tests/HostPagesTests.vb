@@ -359,6 +359,9 @@ Public Class HostPagesTests
             row.Selected = True
             Application.DoEvents()
             Assert.That({form.P4.Checked, form.P8.Checked, form.P10.Checked}, Iz.EqualTo({True, True, True}))
+            ' Letting the row go (another is clicked) leaves the checks as they are.
+            row.Selected = False
+            row.Selected = True
             ' Each priority item sets its own class, and the checks follow it.
             form.P5.PerformClick()
             sleeper.Refresh()
