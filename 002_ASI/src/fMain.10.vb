@@ -244,7 +244,8 @@ Partial Public Class fMain
                 If ListW.Columns.Item(0).Text = "Field" And ListW.Columns.Item(1).Text = "Value" Then
                     For I = 0 To ListW.Items.Count - 1
                         ProBar.Value += 1
-                        ToFile = ListW.Items.Item(I).Text & ": " & ListW.Items.Item(I).SubItems.Item(1).Text
+                        ' A heading or blank row ("Screen", "Folder Info") has no value: its text alone is written.
+                        ToFile = ListW.Items.Item(I).Text & If(ListW.Items.Item(I).SubItems.Count > 1, ": " & ListW.Items.Item(I).SubItems.Item(1).Text, "")
                         WriteToText.WriteLine(ToFile)
                     Next
                 Else

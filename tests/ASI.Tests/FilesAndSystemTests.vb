@@ -252,7 +252,7 @@ Public Class FilesAndSystemTests
     Public Sub WriteListToFileWritesTheShownPageInTheReportFormat()
         Dim out = Path.Combine(dir, "out")
         Directory.CreateDirectory(out)
-        For Each node In {"Region Info", "Fonts"}
+        For Each node In {"System Info", "Fonts"}
             Page(node)
             OnDialog(Sub(d)
                          CType(Owner(d), FolderBrowserDialog).SelectedPath = out
@@ -260,10 +260,12 @@ Public Class FilesAndSystemTests
                      End Sub)
             form.MenuItem12.PerformClick()
         Next
-        Dim region = File.ReadAllLines(Path.Combine(out, "Region Info.txt"))
-        Assert.That(region.Take(6), Iz.EqualTo({"Advanced System Information", "Author: Jordan Ellis", "Version: 1.00", "",
-                                                   "Report Creation Info", "Report About: Region Info"}))
-        Assert.That(region(11), Iz.EqualTo("Current Region: " & Globalization.RegionInfo.CurrentRegion.Name))
+        Dim info = File.ReadAllLines(Path.Combine(out, "System Info.txt"))
+        Assert.That(info.Take(6), Iz.EqualTo({"Advanced System Information", "Author: Jordan Ellis", "Version: 1.00", "",
+                                                 "Report Creation Info", "Report About: System Info"}))
+        ' A Field/Value page: its heading rows alone, the others as "Field: Value".
+        Assert.That(info(11), Iz.EqualTo("Screen"))
+        Assert.That(info(17), Iz.EqualTo("Monitor Count: " & SystemInformation.MonitorCount))
         Dim fonts = File.ReadAllLines(Path.Combine(out, "Fonts.txt"))
         Assert.That(fonts(11), Does.Match("^Font full Name: plain\.ttf, Creation Time: .+, Last Access Time: .+$"))
         Assert.That(fonts.Length, Iz.EqualTo(12))
