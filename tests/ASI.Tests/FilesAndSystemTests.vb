@@ -66,26 +66,12 @@ Public Class FilesAndSystemTests
         Loop
     End Sub
 
-    ' Each row as its texts joined by "|".
     Private Function Rows() As String()
-        Return form.ListW.Items.Cast(Of ListViewItem)().Select(Function(i) String.Join("|",
-            i.SubItems.Cast(Of ListViewItem.ListViewSubItem)().Select(Function(s) s.Text))).ToArray()
-    End Function
-
-    Private Function Find(ByVal nodes As TreeNodeCollection, ByVal text As String) As TreeNode
-        For Each n As TreeNode In nodes
-            If n.Text = text Then Return n
-            Dim c = Find(n.Nodes, text)
-            If c IsNot Nothing Then Return c
-        Next
-        Return Nothing
+        Return RowsOf(form.ListW)
     End Function
 
     Private Function Page(ByVal node As String) As String()
-        form.TreeHS.SelectedNode = Nothing
-        form.TreeHS.SelectedNode = Find(form.TreeHS.Nodes, node)
-        Application.DoEvents()
-        Return Rows()
+        Return PageOf(form, node)
     End Function
 
     Private Function Value(ByVal rows As String(), ByVal field As String) As String

@@ -74,25 +74,8 @@ Public Class HostPagesTests
         Directory.Delete(dir, True)
     End Sub
 
-    Private Shared Function RowsOf(ByVal list As ListView) As String()
-        Return list.Items.Cast(Of ListViewItem)().Select(Function(i) String.Join("|",
-            i.SubItems.Cast(Of ListViewItem.ListViewSubItem)().Select(Function(s) s.Text))).ToArray()
-    End Function
-
-    Private Function Find(ByVal nodes As TreeNodeCollection, ByVal text As String) As TreeNode
-        For Each n As TreeNode In nodes
-            If n.Text = text Then Return n
-            Dim c = Find(n.Nodes, text)
-            If c IsNot Nothing Then Return c
-        Next
-        Return Nothing
-    End Function
-
     Private Function Page(ByVal node As String) As String()
-        form.TreeHS.SelectedNode = Nothing
-        form.TreeHS.SelectedNode = Find(form.TreeHS.Nodes, node)
-        Application.DoEvents()
-        Return RowsOf(form.ListW)
+        Return PageOf(form, node)
     End Function
 
     Private Shared Function Value(ByVal rows As String(), ByVal field As String) As String
