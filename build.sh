@@ -19,12 +19,12 @@ for dll in tests/*/bin/Debug/net48/*.Tests.dll; do
   name=$(basename "$dll" .dll)
   xml=".test-results/$name.xml"
   timeout 900 xvfb-run -a mono "$runner" "$dll" --noheader --labels=Off --result="$xml" || rc=$?
-  # NUnit's agent process now and then breaks off at shutdown ("Connection closed") before the result is
-  # saved: such a run, and only such, is run once more.
-  if [ ! -f "$xml" ]; then echo "$name: the runner ended without a result; running it again"
+  # NUnit's agent process now and then breaks off ("Connection closed") and the result holds no counts:
+  # such a run, and only such, is run once more.
+  if ! grep -q ' total="' "$xml" 2>/dev/null; then echo "$name: the runner ended without a result; running it again"
     rc=0; timeout 900 xvfb-run -a mono "$runner" "$dll" --noheader --labels=Off --result="$xml" || rc=$?; fi
   [ "${rc:-0}" = 0 ] || status=1; rc=0
-  if [ -f "$xml" ]; then
+  if grep -q ' total="' "$xml" 2>/dev/null; then
     p=$(grep -m1 -o ' passed="[0-9]*"' "$xml" | tr -dc 0-9); f=$(grep -m1 -o ' failed="[0-9]*"' "$xml" | tr -dc 0-9)
     passed=$((passed + ${p:-0})); failed=$((failed + ${f:-0}))
   else
