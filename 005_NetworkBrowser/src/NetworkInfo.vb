@@ -4,7 +4,7 @@ Imports System.DirectoryServices
 ''' <summary>
 ''' What the forms read of the network: this computer and its domain (WMI Win32_ComputerSystem), the domain's
 ''' users (WMI Win32_UserAccount) and computers (the directory's WinNT provider), and a computer's services,
-''' logged-on user and operating system (WMI on that computer).
+''' logged-on user, operating system and IP addresses (WMI on that computer).
 ''' </summary>
 Public Class NetworkInfo
 
@@ -58,6 +58,11 @@ Public Class NetworkInfo
     ''' <summary>The operating system, with Name, Version and CSName.</summary>
     Public Function GetComputerOSInfo(ByVal computer_name As String) As ManagementObjectCollection
         Return Query(computer_name, "SELECT * FROM Win32_OperatingSystem")
+    End Function
+
+    ''' <summary>The IP-enabled network adapters, with IPAddress, the adapter's addresses.</summary>
+    Public Function GetComputerIPInfo(ByVal computer_name As String) As ManagementObjectCollection
+        Return Query(computer_name, "SELECT * FROM Win32_NetworkAdapterConfiguration WHERE IPEnabled = True")
     End Function
 
     Private Function Query(ByVal computer_name As String, ByVal wql As String) As ManagementObjectCollection

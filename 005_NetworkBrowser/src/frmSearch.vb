@@ -58,14 +58,17 @@ Public Class frmSearch
                         End If
                     Next
 
-                    ' The list stays hidden until the first computer-name search finishes.
+                    ' The list stays hidden until the first search finishes.
                     Me.lvwSearch.Visible = True
 
-                Case "User Name"
+                Case "User Name", "Service Name", "IP Address"
+                    Me.lvwSearch.Columns.Clear()
+                    Me.lvwSearch.Items.Clear()
+                    For Each item_computer As System.DirectoryServices.DirectoryEntry In oNetwork.GetComputersInfoCollection(Me.DomainName).Children
+                        If Me.IsFoundOn(oNetwork, item_computer.Name) Then Me.ShowCompuerInfo(item_computer.Name)
+                    Next
+                    Me.lvwSearch.Visible = True
 
-                Case "Service Name"
-
-                Case "IP Address"
                 Case Else
                     MsgBox("Not implemented!", MsgBoxStyle.Exclamation, Application.ProductName)
                     Exit Sub
@@ -79,6 +82,33 @@ Public Class frmSearch
         End Try
 
     End Sub
+
+    ''' <summary>
+    ''' Whether the search text is part (any case) of the computer's logged-on user, of the name of one of its
+    ''' services or of one of its IP addresses, by the kind chosen. A computer whose query fails is not found.
+    ''' </summary>
+    Private Function IsFoundOn(ByVal oNetwork As NetworkInfo, ByVal computer_name As String) As Boolean
+        Try
+            Dim values As New List(Of String)
+            Select Case Me.cboSearchList.Text
+                Case "User Name"
+                    For Each info As ManagementObject In oNetwork.GetComputerInfo(computer_name)
+                        values.Add(info("UserName"))
+                    Next
+                Case "Service Name"
+                    For Each info As ManagementObject In oNetwork.GetServicesInfoCollection(computer_name)
+                        values.Add(info("Name"))
+                    Next
+                Case "IP Address"
+                    For Each info As ManagementObject In oNetwork.GetComputerIPInfo(computer_name)
+                        If info("IPAddress") IsNot Nothing Then values.AddRange(info("IPAddress"))
+                    Next
+            End Select
+            Return values.Exists(Function(value) InStr(value, Me.txtSearch.Text, CompareMethod.Text) > 0)
+        Catch ex As Exception
+            Return False
+        End Try
+    End Function
 
     ''' <summary>
     ''' Errors are caught per computer, so one unreachable host does not stop the search loop. Its

@@ -147,12 +147,13 @@ Public Class JobTests
         Assert.That(Messages, [Is].EqualTo({"Select Computer!", "Select Computer!"}))
     End Sub
 
-    ''' <summary>Searches in the open search window for each text; returns the rows found each time.</summary>
-    Private Function Search(ParamArray texts() As String) As List(Of List(Of String))
+    ''' <summary>Searches in the open search window by the kind for each text; returns the rows found each time.</summary>
+    Private Function Search(ByVal kind As String, ParamArray texts() As String) As List(Of List(Of String))
         Dim found As New List(Of List(Of String))
         WhileModal(Sub() m_main.cmdSearch.PerformClick(),
                    Sub(f)
                        Dim s As frmSearch = DirectCast(f, frmSearch)
+                       s.cboSearchList.SelectedItem = kind
                        For Each t As String In texts
                            s.txtSearch.Text = t
                            WhileModal(Sub() s.cmdSearch.PerformClick())
@@ -165,16 +166,60 @@ Public Class JobTests
 
     <Test>
     Public Sub Search_ComputerNamePartIgnoringCase_ListsUserAndOs()
-        Dim found As List(Of List(Of String)) = Search("dc")
+        Dim found As List(Of List(Of String)) = Search("Computer Name", "dc")
         Assert.That(found(0), [Is].EqualTo({"SRV-DC|TESTDOM\bob|OS SRV-DC 5.1 SRV-DC"}))
         Assert.That(Messages, [Is].Empty)
     End Sub
 
     <Test>
     Public Sub Search_NoMatchListsNothing_EmptyTextAsksForCriteria()
-        Dim found As List(Of List(Of String)) = Search("zz", "")
+        Dim found As List(Of List(Of String)) = Search("Computer Name", "zz", "")
         Assert.That(found(0), [Is].Empty)
         Assert.That(Messages, [Is].EqualTo({"Please enter search criteria!"}))
+    End Sub
+
+    <Test>
+    Public Sub Search_UserName_ListsComputersWhoseLoggedOnUserHoldsTheText()
+        Dim found As List(Of List(Of String)) = Search("User Name", "BOB", "testdom\")
+        Assert.That(found(0), [Is].EqualTo({"SRV-DC|TESTDOM\bob|OS SRV-DC 5.1 SRV-DC"}))
+        Assert.That(found(1), [Is].EqualTo({"WS1|TESTDOM\ann|OS WS1 5.1 WS1", "SRV-DC|TESTDOM\bob|OS SRV-DC 5.1 SRV-DC"}))
+        Assert.That(Messages, [Is].Empty)
+    End Sub
+
+    <Test>
+    Public Sub Search_ServiceName_ListsComputersWithAServiceNamedLikeIt()
+        Dim found As List(Of List(Of String)) = Search("Service Name", "spool", "ta")
+        Assert.That(found(0), [Is].EqualTo({"WS1|TESTDOM\ann|OS WS1 5.1 WS1"}))
+        Assert.That(found(1), [Is].EqualTo({"SRV-DC|TESTDOM\bob|OS SRV-DC 5.1 SRV-DC"}))
+    End Sub
+
+    ''' <summary>Gives the machine an IP-enabled adapter with the addresses in the test's host state.</summary>
+    Private Sub AddAdapter(ByVal machine_name As String, ParamArray addresses() As String)
+        Dim file As String = Path.Combine(m_dir, "host.xml")
+        Dim host As XElement = XElement.Load(file)
+        host.Elements("machine").First(Function(m) m.@name = machine_name).Add(
+            <object class="Win32_NetworkAdapterConfiguration">
+                <property name="IPEnabled" type="Boolean">true</property>
+                <property name="IPAddress" type="String[]"><%= addresses.Select(Function(a) <value><%= a %></value>) %></property>
+            </object>)
+        host.Save(file)
+    End Sub
+
+    <Test>
+    Public Sub Search_IPAddress_ListsComputersWithSuchAnAddressOnAnyAdapter()
+        AddAdapter("WS1", "192.0.2.10")
+        AddAdapter("SRV-DC", "198.51.100.7", "192.0.2.20")
+        Dim found As List(Of List(Of String)) = Search("IP Address", "192.0.2", "198.51")
+        Assert.That(found(0).Select(Function(r) r.Split("|"c)(0)), [Is].EqualTo({"WS1", "SRV-DC"}))
+        Assert.That(found(1).Select(Function(r) r.Split("|"c)(0)), [Is].EqualTo({"SRV-DC"}))
+    End Sub
+
+    <Test>
+    Public Sub Search_AComputerWhoseQueryFailsIsSkipped()
+        ' No machine has an adapter class: each computer's query fails, and the search goes on without an error.
+        Dim found As List(Of List(Of String)) = Search("IP Address", "192.0.2")
+        Assert.That(found(0), [Is].Empty)
+        Assert.That(Messages, [Is].Empty)
     End Sub
 
 End Class
