@@ -13,7 +13,7 @@ case $part in
   004) exe=004_SimpleEncryptor/src/bin/Debug/net48/SimpleEncryptor.exe ;;
   005) exe=005_NetworkBrowser/src/bin/Debug/net48/NetworkBrowser.exe ;;
   007) exe=007_MyNetwork/src/bin/Debug/net48/MyNetwork.exe ;;
-  009) exe=009_obleTecWTR/src/bin/Debug/net48/obleTecWTR.exe ;;
+  009) exe=009_obleTecWTR/src/bin/Debug/net48/webmirror.exe ;;
   *) echo "unknown part $part" >&2; exit 2 ;;
 esac
 scratch=$(mktemp -d /tmp/suite-host.XXXXXX)

@@ -36,6 +36,6 @@ Public Class frmComments
     End Sub
 
     Private Sub frmComments_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-
+        cTimComments.Start()
     End Sub
 End Class

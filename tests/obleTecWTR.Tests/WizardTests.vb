@@ -161,12 +161,19 @@ Public Class WizardTests
         objSettings.applyAndSaveSettings()
         objSettings.Dispose()
 
+        ' The key is named after the program's own GUID; the handler and the script name the program's files
+        ' (applicationPath is the test runner's folder here: they are looked for beside the program).
+        Assert.That(IOUtility.applicationGUID(), [Is].Not.EqualTo(Guid.Empty))
+        Dim strProgramFolder As String = Path.GetDirectoryName(GetType(IEIntegrate).Assembly.Location)
         Using objKey As RegistryKey = Registry.LocalMachine.OpenSubKey(strKey)
             Assert.That(objKey.GetValue("MenuText"), [Is].EqualTo("WebMirror"))
+            Dim strScript As String = objKey.GetValue("Script").ToString()
+            Assert.That(File.Exists(Path.Combine(strProgramFolder, strScript.Substring(strScript.LastIndexOf("\"c) + 1))), [Is].True)
         End Using
         Using objKey As RegistryKey = Registry.ClassesRoot.OpenSubKey("webmirror\Shell\Open\Command")
             Assert.That(objKey.GetValue(""), [Is].EqualTo(IOUtility.applicationPath() & "\webmirror.exe ""%1"""))
         End Using
+        Assert.That(Path.GetFileName(GetType(IEIntegrate).Assembly.Location), [Is].EqualTo("webmirror.exe"))
         objSettings = New frmSettings()
         Assert.That(objSettings.cbxIEIntegrate.Checked, [Is].True)
         objSettings.cbxIEIntegrate.Checked = False
@@ -207,6 +214,20 @@ Public Class WizardTests
         Application.DoEvents()
         Assert.That(objStats.lvwStats.Items.Cast(Of ListViewItem)().Select(Function(i) i.SubItems(1).Text), [Is].All.Empty)
         objStats.Dispose()
+    End Sub
+
+    <Test>
+    Public Sub commentsScrollWithoutAnActivatedEvent()
+        Dim objComments As New frmComments()
+        objComments.Show()
+        Dim intTop As Integer = objComments.lblComments.Top
+        Dim datEnd As DateTime = DateTime.Now.AddSeconds(3)
+        While objComments.lblComments.Top = intTop AndAlso DateTime.Now < datEnd
+            Application.DoEvents()
+            Thread.Sleep(20)
+        End While
+        Assert.That(objComments.lblComments.Top, [Is].LessThan(intTop))
+        objComments.Dispose()
     End Sub
 
     <Test>
