@@ -19,9 +19,10 @@ for dll in tests/*/bin/Debug/net48/*.Tests.dll; do
   name=$(basename "$dll" .dll)
   xml=".test-results/$name.xml"
   timeout 900 xvfb-run -a mono "$runner" "$dll" --noheader --labels=Off --result="$xml" || rc=$?
-  # NUnit's agent process now and then breaks off ("Connection closed") and the result holds no counts:
-  # such a run, and only such, is run once more.
-  if ! grep -q ' total="' "$xml" 2>/dev/null; then echo "$name: the runner ended without a result; running it again"
+  # NUnit's agent process now and then breaks off ("Connection closed") and the result holds no counts, or
+  # (seen once) the display that xvfb-run started could not be opened: such a run, and only such, is run once more.
+  if ! grep -q ' total="' "$xml" 2>/dev/null || grep -q 'Could not open display' "$xml"; then
+    echo "$name: the runner ended without a result or without a display; running it again"
     rc=0; timeout 900 xvfb-run -a mono "$runner" "$dll" --noheader --labels=Off --result="$xml" || rc=$?; fi
   [ "${rc:-0}" = 0 ] || status=1; rc=0
   if grep -q ' total="' "$xml" 2>/dev/null; then
