@@ -74,30 +74,10 @@ Public Class FilesAndSystemTests
         Return PageOf(form, node)
     End Function
 
-    Private Function Value(ByVal rows As String(), ByVal field As String) As String
-        Return rows.First(Function(r) r.StartsWith(field & "|")).Substring(field.Length + 1)
-    End Function
-
-    ' Acts on the next modal window (a file or folder dialog, a message box) once it is open.
-    Private Sub OnDialog(ByVal act As Action(Of Form))
-        Dim t As New Timer With {.Interval = 100}
-        AddHandler t.Tick, Sub()
-                               Dim d = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.Modal)
-                               If d Is Nothing Then Return
-                               t.Stop()
-                               act(d)
-                           End Sub
-        t.Start()
-    End Sub
-
     ' The dialog's own object (Mono keeps it in its form's field "owner").
     Private Function Owner(ByVal d As Form) As CommonDialog
         Return CType(d.GetType().GetField("owner", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(d), CommonDialog)
     End Function
-
-    Private Sub Click(ByVal d As Form, ByVal button As String)
-        d.Controls.OfType(Of Button)().First(Function(b) b.Text = button).PerformClick()
-    End Sub
 
     <Test>
     Public Sub StartShowsTheSplashThenTheTreeAndKeepsTheStatusBarCurrent()

@@ -78,31 +78,11 @@ Public Class HostPagesTests
         Return PageOf(form, node)
     End Function
 
-    Private Shared Function Value(ByVal rows As String(), ByVal field As String) As String
-        Return rows.First(Function(r) r.StartsWith(field & "|")).Substring(field.Length + 1)
-    End Function
-
     ' Selects the row whose first cell is text.
     Private Sub SelectRow(ByVal text As String)
         form.ListW.SelectedItems.Clear()
         form.ListW.Items.Cast(Of ListViewItem)().First(Function(i) i.Text = text).Selected = True
         Application.DoEvents()
-    End Sub
-
-    ' Acts on the next modal window (a file or folder dialog, a message box) once it is open.
-    Private Sub OnDialog(ByVal act As Action(Of Form))
-        Dim t As New Timer With {.Interval = 100}
-        AddHandler t.Tick, Sub()
-                               Dim d = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(x) x.Modal)
-                               If d Is Nothing Then Return
-                               t.Stop()
-                               act(d)
-                           End Sub
-        t.Start()
-    End Sub
-
-    Private Shared Sub Click(ByVal d As Form, ByVal button As String)
-        d.Controls.OfType(Of Button)().First(Function(b) b.Text = button).PerformClick()
     End Sub
 
     ' The text of Mono's message box form.

@@ -1,7 +1,8 @@
 Imports System.Linq
 Imports System.Windows.Forms
 
-' What both fixtures read of fMain: a page chosen in its tree, a list's rows.
+' What both fixtures read of fMain (a page chosen in its tree, a list's rows, a field's value) and how they
+' answer its dialogs.
 Friend Module TreePages
 
     ' Each row as its texts joined by "|".
@@ -26,5 +27,26 @@ Friend Module TreePages
         Application.DoEvents()
         Return RowsOf(form.ListW)
     End Function
+
+    ' The value of the "Field|Value" row of field.
+    Function Value(ByVal rows As String(), ByVal field As String) As String
+        Return rows.First(Function(r) r.StartsWith(field & "|")).Substring(field.Length + 1)
+    End Function
+
+    ' Acts on the next modal window (a file or folder dialog, a message box) once it is open.
+    Sub OnDialog(ByVal act As Action(Of Form))
+        Dim t As New Timer With {.Interval = 100}
+        AddHandler t.Tick, Sub()
+                               Dim d = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.Modal)
+                               If d Is Nothing Then Return
+                               t.Stop()
+                               act(d)
+                           End Sub
+        t.Start()
+    End Sub
+
+    Sub Click(ByVal d As Form, ByVal button As String)
+        d.Controls.OfType(Of Button)().First(Function(b) b.Text = button).PerformClick()
+    End Sub
 
 End Module
