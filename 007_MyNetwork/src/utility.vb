@@ -185,6 +185,7 @@ Module utility
         Dim boDnsEnable As Boolean
         Dim boWinsEnable As Boolean
         Dim dsProfile As System.Data.DataSet
+        Dim frmFlash As flash
 
         dsProfile = get_profile()
 
@@ -280,7 +281,7 @@ Module utility
                 End If
 
             Else
-                Dim frmFlash As New flash
+                frmFlash = New flash
                 Dim inti As Integer
                 frmFlash.strStatus = "Enable DHCP"
                 frmFlash.Show()
@@ -374,13 +375,8 @@ Module utility
             If boWinsEnable = True Then
                 mboIP = mo.GetMethodParameters("SetWINSServer")
 
-                strArrGateway = New String(0) {}
-                strArrGateway(0) = strSecWins
-                mboIP("WINSPrimaryServer") = strArrGateway
-
-                strArrGateway = New String(0) {}
-                strArrGateway(0) = strAltWins
-                mboIP("WINSSecondaryServer") = strArrGateway
+                mboIP("WINSPrimaryServer") = strSecWins
+                mboIP("WINSSecondaryServer") = strAltWins
 
                 retMBO = mo.InvokeMethod("SetWINSServer", mboIP, Nothing)
                 ' This line is appended whatever the return value is, with the code shown after
@@ -388,6 +384,7 @@ Module utility
                 strFullstatus = strFullstatus & "WINS Server Add." & retMBO("ReturnValue") & vbCrLf
             End If
         Catch e As Management.ManagementException
+            If frmFlash IsNot Nothing Then frmFlash.Close()
             MessageBox.Show("An error occurred while trying to execute the WMI method: " + e.Message)
         End Try
 

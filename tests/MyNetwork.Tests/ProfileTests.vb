@@ -25,7 +25,7 @@ Public Class ProfileTests
             "dns2=192.0.2.54" & vbLf & "wins=" & wins & vbLf & "wins1=192.0.2.137" & vbLf & "wins2=192.0.2.138" & vbLf & vbLf
     End Function
 
-    ''' <summary>The calls recorded under the adapter with this Index: "Method Param=v1,v2 ...".</summary>
+    ''' <summary>The calls recorded under the adapter with this Index: "Method Param=v1,v2 ..." (an array), "Param='v'" (a plain value).</summary>
     Private Function Calls(ByVal index As Integer) As String()
         Dim doc As New XmlDocument
         doc.Load(Path.Combine(dir, "host.xml"))
@@ -33,7 +33,11 @@ Public Class ProfileTests
         For Each c As XmlElement In doc.SelectNodes("//object[property[@name='Index']='" & index & "']/call")
             Dim text As String = c.GetAttribute("method")
             For Each p As XmlElement In c.SelectNodes("property")
-                text &= " " & p.GetAttribute("name") & "=" & String.Join(",", p.SelectNodes("value").Cast(Of XmlNode).Select(Function(v) v.InnerText))
+                If p.GetAttribute("type").EndsWith("[]") Then
+                    text &= " " & p.GetAttribute("name") & "=" & String.Join(",", p.SelectNodes("value").Cast(Of XmlNode).Select(Function(v) v.InnerText))
+                Else
+                    text &= " " & p.GetAttribute("name") & "='" & p.InnerText & "'"
+                End If
             Next
             result.Add(text)
         Next
@@ -57,7 +61,7 @@ Public Class ProfileTests
             "EnableStatic IPAddress=192.0.2.50 SubnetMask=255.255.255.0",
             "SetGateways DefaultIPGateway=192.0.2.1 GatewayCostMetric=1",
             "SetDNSServerSearchOrder DNSServerSearchOrder=192.0.2.53,192.0.2.54",
-            "SetWINSServer WINSPrimaryServer=192.0.2.137 WINSSecondaryServer=192.0.2.138"}))
+            "SetWINSServer WINSPrimaryServer='192.0.2.137' WINSSecondaryServer='192.0.2.138'"}))
         Assert.That(Calls(2), [Is].Empty)
         Assert.That(output, Does.Contain("message: Return form set IP Addr0" & vbLf & "Default Gateway Add.0" & vbLf & "DNS Server Add.0" & vbLf & "WINS Server Add.0"))
     End Sub
