@@ -49,6 +49,7 @@ Public Class DomainInfo
 
                 ' Each pass overwrites dc, so only the last controller is kept.
                 dc = objController.Name
+                objController.Dispose()
 
             Next objController
 
@@ -56,6 +57,7 @@ Public Class DomainInfo
             MsgBox("Error getting Domain Controller:" & vbCrLf & ex.ToString, MsgBoxStyle.Exclamation, Application.ProductName)
 
         Finally
+            If objDomain IsNot Nothing Then objDomain.Dispose()
             objDomain = Nothing
         End Try
         Return dc
@@ -94,7 +96,10 @@ Public Class DomainInfo
             MsgBox("Error searching domain info: " & vbCrLf & ex.ToString, MsgBoxStyle.Exclamation, Application.ProductName)
 
         Finally
+            If mySearchResultColl IsNot Nothing Then mySearchResultColl.Dispose()
+            If mySearcher IsNot Nothing Then mySearcher.Dispose()
             mySearcher = Nothing
+            If entry IsNot Nothing Then entry.Dispose()
             entry = Nothing
 
         End Try

@@ -112,8 +112,8 @@ Public Class frmNetworkBrowser
     End Sub
 
     Private Overloads Function ShowComputerList(ByVal domain_node As System.Windows.Forms.TreeNode) As Boolean
+        Dim objComputersEntry As System.DirectoryServices.DirectoryEntry
         Try
-            Dim objComputersEntry As System.DirectoryServices.DirectoryEntry
             Dim objComputerEntry As System.DirectoryServices.DirectoryEntry
             Dim objComputerNode As System.Windows.Forms.TreeNode
 
@@ -133,13 +133,13 @@ Public Class frmNetworkBrowser
                         .Value = .Value + 1
                         Application.DoEvents()
                     End With
+                    objComputerEntry.Dispose()
                 Next
             End With
-            If objComputerEntry IsNot Nothing Then objComputerEntry.Dispose()
-            objComputersEntry.Dispose()
         Catch ex As Exception
             MsgBox("Error loading user list:" & vbCrLf & ex.ToString, MsgBoxStyle.Exclamation, Application.ProductName)
         Finally
+            If objComputersEntry IsNot Nothing Then objComputersEntry.Dispose()
         End Try
     End Function
 

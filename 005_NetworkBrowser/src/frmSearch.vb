@@ -115,6 +115,8 @@ Public Class frmSearch
     ''' row keeps only the computer name.
     ''' </summary>
     Private Sub ShowCompuerInfo(ByVal computer_name As String)
+        Dim col As ManagementObjectCollection
+        Dim info As ManagementObject
         Try
             ' Columns are cleared before each search, so they are added once per search. A width
             ' of -1 sizes each column to its longest item.
@@ -128,28 +130,24 @@ Public Class frmSearch
 
             Dim oNetwork As New NetworkInfo(False)
 
-            Dim col As ManagementObjectCollection
-            Dim info As ManagementObject
-
             col = oNetwork.GetComputerInfo(computer_name)
             ' Sub-items fill columns in order, so the user query must run before the OS query. If
             ' it returns no rows, the OS text lands under "User".
             For Each info In col
                 lvwIeam.SubItems.Add(info("UserName"))
             Next
+            col.Dispose()
 
             col = oNetwork.GetComputerOSInfo(computer_name)
             For Each info In col
                 lvwIeam.SubItems.Add(info("Name") & " " & info("Version") & " " & info("csname"))
             Next
 
-            info.Dispose()
-            col.Dispose()
-
         Catch ex As Exception
             MsgBox("Error loading computer info:" & vbNewLine & ex.ToString, MsgBoxStyle.Exclamation, Application.ProductName)
         Finally
-
+            If info IsNot Nothing Then info.Dispose()
+            If col IsNot Nothing Then col.Dispose()
         End Try
 
     End Sub

@@ -5,6 +5,8 @@ Imports System.Xml
 Namespace System.DirectoryServices.ActiveDirectory
 
     Public Class Domain
+        Implements IDisposable
+
         Private ReadOnly m_name As String
 
         Private Sub New(ByVal name As String)
@@ -26,9 +28,14 @@ Namespace System.DirectoryServices.ActiveDirectory
             Next
             Return New DomainControllerCollection(list)
         End Function
+
+        Public Sub Dispose() Implements IDisposable.Dispose
+        End Sub
     End Class
 
     Public Class DomainController
+        Implements IDisposable
+
         Private ReadOnly m_name As String
 
         Friend Sub New(ByVal name As String)
@@ -40,6 +47,9 @@ Namespace System.DirectoryServices.ActiveDirectory
                 Return m_name
             End Get
         End Property
+
+        Public Sub Dispose() Implements IDisposable.Dispose
+        End Sub
     End Class
 
     Public Class DomainControllerCollection

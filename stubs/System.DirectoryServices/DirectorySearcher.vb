@@ -5,6 +5,7 @@ Imports System.Xml
 Namespace System.DirectoryServices
 
     Public Class DirectorySearcher
+        Inherits ComponentModel.Component
 
         Private ReadOnly m_root As DirectoryEntry
 
@@ -38,9 +39,13 @@ Namespace System.DirectoryServices
 
     Public Class SearchResultCollection
         Inherits ObjectModel.ReadOnlyCollection(Of SearchResult)
+        Implements IDisposable
 
         Friend Sub New(ByVal list As IList(Of SearchResult))
             MyBase.New(list)
+        End Sub
+
+        Public Sub Dispose() Implements IDisposable.Dispose
         End Sub
     End Class
 
