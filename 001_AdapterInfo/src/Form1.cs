@@ -247,7 +247,8 @@ namespace AdapterInfo
 					{
 						//* not a DHCP client, but we'll get the IP address like DHCP
 						//* IP address is an array, so you have to walk the tree
-						string [] sArray = (string []) AdaptersIP.GetValue("IPAddress", AdaptersIP);
+						//* (an empty one where the key holds no IPAddress either, e.g. a lease still pending)
+						string [] sArray = (string []) AdaptersIP.GetValue("IPAddress", new string [0]);
 
 						AdapterInfoTextBox.Text += "Network adapter: " + MachineName.ToString() + "\r\n";
 						for (int i = 0 ; i < sArray.Length; i++ )
@@ -258,7 +259,9 @@ namespace AdapterInfo
 						AdapterInfoTextBox.Text += "MAC Address: " + PhysAddr + "\r\n\r\n";
 
 					}
+					AdaptersIP.Close();
 				}
+				InterfacesKey.Close();
 					
 				//* move on to the next adapter in the list
 				pStructure = MyStructure.Next;

@@ -69,6 +69,15 @@ namespace AdapterInfo.Tests
         }
 
         [Test]
+        public void AdapterKeyWithoutAnyAddress()
+        {
+            using (RegistryKey key = Registry.LocalMachine.CreateSubKey(Interfaces + @"\lo"))
+                key.SetValue("EnableDHCP", 1);
+
+            Assert.That(Click(1), Is.EqualTo("Network adapter: lo\r\nMAC Address: 00:00:00:00:00:00\r\n\r\nNo network adapters configured/present\r\n"));
+        }
+
+        [Test]
         public void NoAdapterInRegistry()
         {
             Assert.That(Click(1), Is.EqualTo("No network adapters configured/present\r\n"));
