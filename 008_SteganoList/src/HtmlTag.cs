@@ -102,8 +102,23 @@ namespace SteganoList
                     else if ((stage == HtmlTag.PostionInTag.Space) &&
                              (text[i] != ' '))
                     {
-                        stage = HtmlTag.PostionInTag.AttributeName;
-                        partBeginPosition = i;
+                        // Right after "name=" an unquoted value runs to the next white space or the
+                        // end and is stored as it stands: for target=_blank the value is _blank.
+                        if ((attribute != null) && (text[i - 1] == '='))
+                        {
+                            partBeginPosition = i;
+                            while (i < text.Length - 1 && !char.IsWhiteSpace(text[i + 1]))
+                            {
+                                i++;
+                            }
+                            attribute.Value = text.Substring(partBeginPosition, i + 1 - partBeginPosition);
+                            attribute = null;
+                        }
+                        else
+                        {
+                            stage = HtmlTag.PostionInTag.AttributeName;
+                            partBeginPosition = i;
+                        }
                     }
                     else if ((stage == HtmlTag.PostionInTag.AttributeName) &&
                                  (text[i] == '=' || char.IsWhiteSpace(text[i]) || i == text.Length - 1))
@@ -156,8 +171,8 @@ namespace SteganoList
 
             public HtmlAttribute(string name)
             {
-                // The name is stored in lower case. Value stays empty until a closing quote is
-                // found.
+                // The name is stored in lower case. Value stays empty until a closing quote or
+                // an unquoted value is found.
                 this.name = name.ToLower();
                 this.value = string.Empty;
                 this.handled = false;

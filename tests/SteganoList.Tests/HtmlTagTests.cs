@@ -21,6 +21,14 @@ namespace SteganoList.Tests
         }
 
         [Test]
+        public void UnquotedValues()
+        {
+            string[] attributes = Parse("<td width=50% class=x nowrap", out string name);
+            Assert.That(name, Is.EqualTo("td"));
+            Assert.That(attributes, Is.EqualTo(new[] { "width=50%", "class=x", "nowrap=" }));
+        }
+
+        [Test]
         public void NameWithoutAttributes()
         {
             Assert.That(Parse("<br", out string name), Is.Empty);
