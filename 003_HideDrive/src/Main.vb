@@ -30,7 +30,8 @@ Public Class Main
         LV.Items.Clear()
 
         'Check if a value for NoDrives exists in the Explorer policies Registry key 
-        Regkey = Registry.CurrentUser.OpenSubKey("Software\Microsoft\Windows\CurrentVersion\Policies\Explorer", True)
+        ' Opened for reading only, and made when it is missing.
+        Regkey = Registry.CurrentUser.CreateSubKey("Software\Microsoft\Windows\CurrentVersion\Policies\Explorer", RegistryKeyPermissionCheck.ReadSubTree)
         DrValue = Regkey.GetValue("NoDrives", -1)
         Regkey.Close()
 
@@ -292,9 +293,16 @@ Public Class Main
             Regkey.Close()
         End If
 
-        ' The key is opened writable; the new policy value takes effect after a restart, hence the
+        ' The key is opened writable, made when it is missing; where that fails the error is shown
+        ' and the list read again. The new policy value takes effect after a restart, hence the
         ' prompt below.
-        Regkey = Registry.CurrentUser.OpenSubKey("Software\Microsoft\Windows\CurrentVersion\Policies\Explorer", True)
+        Err.Clear()
+        Regkey = Registry.CurrentUser.CreateSubKey("Software\Microsoft\Windows\CurrentVersion\Policies\Explorer")
+        If Err.Number <> 0 Then
+            MsgBox(Err.Description, MsgBoxStyle.Exclamation)
+            GetDrives()
+            Return
+        End If
         Regkey.SetValue("NoDrives", val)
         Regkey.Close()
 
@@ -433,7 +441,13 @@ Public Class Main
         Regkey.SetValue("Drives", SelectedItems)
         Regkey.Close()
 
-        Regkey = Registry.CurrentUser.OpenSubKey("Software\Microsoft\Windows\CurrentVersion\Policies\Explorer", True)
+        Err.Clear()
+        Regkey = Registry.CurrentUser.CreateSubKey("Software\Microsoft\Windows\CurrentVersion\Policies\Explorer")
+        If Err.Number <> 0 Then
+            MsgBox(Err.Description, MsgBoxStyle.Exclamation)
+            GetDrives()
+            Return
+        End If
         Regkey.SetValue("NoDrives", val)
         Regkey.Close()
 
