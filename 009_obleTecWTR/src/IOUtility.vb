@@ -149,8 +149,8 @@ Public Class IOUtility
 
     ''' <summary>
     ''' Returns Nothing for a missing file; read errors propagate, and Finally only closes the
-    ''' stream. FileStream with FileMode.Open requests read-write access, so a read-only file
-    ''' throws. CInt limits the size to under 2 GB.
+    ''' stream. The file is opened for reading only, so a read-only file can be read. CInt limits
+    ''' the size to under 2 GB.
     ''' </summary>
     Public Shared Function fileToByteArray(ByVal iFileName As String) As Byte()
 
@@ -158,7 +158,7 @@ Public Class IOUtility
         If File.Exists(iFileName) Then
             Try
                 Dim oBuffer() As Byte
-                oFileStream = New FileStream(iFileName, FileMode.Open)
+                oFileStream = New FileStream(iFileName, FileMode.Open, FileAccess.Read)
                 ' The upper bound is Length - 1, so an empty file gives a zero-length array.
                 ReDim oBuffer(CInt(oFileStream.Length) - 1)
                 oFileStream.Read(oBuffer, 0, CInt(oFileStream.Length))
@@ -216,10 +216,14 @@ Public Class IOUtility
         Dim oIMG As Image
 
         oAsm = System.Reflection.Assembly.GetExecutingAssembly()
-        ' The key is the full manifest resource name. An unknown name returns Nothing, and the
-        ' next line then throws.
+        ' The key is the full manifest resource name. An unknown name returns Nothing, and
+        ' FromStream then throws.
         oStm = oAsm.GetManifestResourceStream(iKey)
-        oIMG = Drawing.Image.FromStream(oStm, False)
+        ' The image read from the stream needs it as long as it lives: a copy is returned, so the
+        ' stream can be closed.
+        Using oStmIMG As Image = Drawing.Image.FromStream(oStm, False)
+            oIMG = New Bitmap(oStmIMG)
+        End Using
         oStm.Close()
         Return oIMG
 

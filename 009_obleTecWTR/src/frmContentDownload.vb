@@ -198,7 +198,8 @@ Public Class frmContentDownload
 
 
     ''' <summary>
-    ''' If the move fails, the file is left in place and is not recorded as downloaded.
+    ''' If the move fails, the file is left in place, is not recorded as downloaded, and the error
+    ''' is shown on the status link.
     ''' </summary>
     Private Sub storeFile(ByVal iSourceURI As Uri, ByVal iFileName As String)
 
@@ -206,6 +207,10 @@ Public Class frmContentDownload
 
         ext = iSourceURI.ToString.Substring(iSourceURI.ToString.LastIndexOf(".") + 1, iSourceURI.ToString.Length - iSourceURI.ToString.LastIndexOf(".") - 1)
         extrName = iSourceURI.ToString.Substring(iSourceURI.ToString.LastIndexOf("/") + 1, iSourceURI.ToString.Length - iSourceURI.ToString.LastIndexOf("/") - 1)
+        ' A folder address has no last segment, and an extensionless one no dot: such a file is
+        ' stored without an extension, a folder's under the name Download.
+        If extrName.Length = 0 Then extrName = "Download"
+        If extrName.IndexOf(".") < 0 Then extrName = extrName & "." : ext = String.Empty
         fileName = extrName.Substring(0, extrName.IndexOf("."))
 
         If doGetProperty(5, "destination").ToString = "folder" Then
@@ -225,7 +230,8 @@ Public Class frmContentDownload
                 cAltContentDownloaded.Add(fileToDownload)
 
             Catch ex As Exception
-
+                lnkStatus.Text = "Error"
+                lnkStatus.Tag = ex
             End Try
 
         Else
@@ -243,7 +249,8 @@ Public Class frmContentDownload
                 System.IO.File.Move(iFileName, fileToDownload)
                 cAltContentDownloaded.Add(fileToDownload)
             Catch ex As Exception
-
+                lnkStatus.Text = "Error"
+                lnkStatus.Tag = ex
             End Try
 
         End If

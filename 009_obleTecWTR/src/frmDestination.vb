@@ -308,6 +308,7 @@ Public Class frmDestination
         txtZIPPath.Text = properties("destzip").ToString
         txtZIPPass.Text = properties("zippass").ToString
         cbxDeleteOrig.Checked = CBool(properties("deleteorig"))
+        cbxOriginalNames.Checked = CBool(properties("useorignames"))
 
         'Set referer for hour downloader...
         replaceProperty("referer", doGetProperty(1, "uri").ToString)
@@ -362,6 +363,7 @@ Public Class frmDestination
         gINIConfig.WriteString("usersettings", "uniquedir", cbxUniqueDir.Checked.ToString)
         gINIConfig.WriteString("usersettings", "zippass", txtZIPPass.Text.ToString)
         gINIConfig.WriteString("usersettings", "deleteorig", cbxDeleteOrig.Checked.ToString)
+        gINIConfig.WriteString("usersettings", "useorignames", properties("useorignames").ToString)
 
         'Save config for hour downloader...
         gINIConfig.WriteString("usersettings", "contentauthenticate", properties("authentication").ToString)

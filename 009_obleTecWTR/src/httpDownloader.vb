@@ -160,17 +160,13 @@ Public Class httpDownloader
     End Function
     Private Sub doStart()
 
-        ' Set before any network work, so a cancel from now on is handled inside the loop rather
-        ' than raised at once.
-        cBlnDownloading = True
-
         Dim cBuffer() As Byte = New Byte(bufferSize) {}
-        Dim cFileStream As IO.FileStream
+        Dim cFileStream As IO.FileStream = Nothing
         Dim cBytesRead As Integer
         Dim cBytesWritten As Integer
-        Dim cInput As IO.Stream
+        Dim cInput As IO.Stream = Nothing
         Dim cRequest As HttpWebRequest
-        Dim cResponse As HttpWebResponse
+        Dim cResponse As HttpWebResponse = Nothing
 
         Try
             cIntStartTick = Environment.TickCount
@@ -204,8 +200,8 @@ Public Class httpDownloader
             Do While cBytesRead > 0
                 RaiseEvent downloadProgress(cObjDownloadTag, cBytesWritten, cResponse.ContentLength)
                 cFileStream.Write(cBuffer, 0, cBytesRead)
-                cBytesRead = cInput.Read(cBuffer, 0, bufferSize)
                 cBytesWritten += cBytesRead
+                cBytesRead = cInput.Read(cBuffer, 0, bufferSize)
                 ' Average bytes per second since the start, and 0 until one second rounds up:
                 ' 300000 bytes after 3 s gives 100000.
                 cIntCurSpeed = IIf(currentSecond = 0, 0, cBytesWritten / currentSecond)
@@ -231,6 +227,14 @@ Public Class httpDownloader
             RaiseEvent downloadComplete(cObjDownloadTag, fileName)
         Catch ex As Exception
             cTimEllapse.Stop()
+            ' A failed read or file leaves the file, the input and the response open: they are let
+            ' go here, and a second failure while closing does not end the download thread.
+            Try
+                If cFileStream IsNot Nothing Then cFileStream.Close()
+                If cInput IsNot Nothing Then cInput.Close()
+                If cResponse IsNot Nothing Then cResponse.Close()
+            Catch
+            End Try
             cBlnDownloading = False
             RaiseEvent downloadError(cObjDownloadTag, ex)
         End Try
@@ -244,6 +248,9 @@ Public Class httpDownloader
         cBlnStartable = False
         cObjDownloadTag = iDownloadTag
         cIntCurSpeed = 0
+        ' Set before the thread starts, so a cancel from now on is handled inside the loop rather
+        ' than raised at once.
+        cBlnDownloading = True
         cTrdDownloadThread = New Threading.Thread(AddressOf doStart)
         ' A background thread does not keep the process alive.
         cTrdDownloadThread.IsBackground = True

@@ -13,8 +13,8 @@ Public Class toolTipParentMessages
     Inherits System.Windows.Forms.NativeWindow
 
     Public Structure NMHDR
-        Public hwndFrom As Integer
-        Public idfrom As Integer
+        Public hwndFrom As IntPtr
+        Public idfrom As IntPtr
         Public code As Integer
     End Structure
 

@@ -10,6 +10,9 @@ Public Class wavPlayer
     Private Const SND_ASYNC As Integer = &H1
     Private Const SND_MEMORY As Integer = &H4
 
+    ' The block of the last sound played, freed when the next sound replaces it.
+    Private cPtrSound As IntPtr = IntPtr.Zero
+
     ''' <summary>
     ''' Plays an in-memory WAV asynchronously. Sound is on unless the setting text differs from
     ''' "True"; a missing setting counts as on. Returns False when sound is off.
@@ -20,8 +23,11 @@ Public Class wavPlayer
             ' Allocating the memory
             Dim pntr As IntPtr
             ' With SND_MEMORY and SND_ASYNC, PlaySound keeps reading this block after the call
-            ' returns.
+            ' returns, so the previous block is freed only once its sound is stopped.
+            PlaySoundBuffer(IntPtr.Zero, 0, 0)
+            Marshal.FreeHGlobal(cPtrSound)
             pntr = Marshal.AllocHGlobal(iBuffer.Length)
+            cPtrSound = pntr
             ' Copy the byte array to IntPtr
             Marshal.Copy(iBuffer, 0, pntr, iBuffer.Length)
             ' Play the buffer!!!

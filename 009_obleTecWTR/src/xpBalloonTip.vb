@@ -541,8 +541,8 @@ Public Class xpBalloonTip
     Private Function makeLong(ByVal iLow As Integer, ByVal iHigh As Integer) As Long
 
         ' loWord keeps both halves within -32768 to 32767, so 65536 * loWord(iHigh) stays
-        ' inside Integer range.
-        Return loWord(iLow) Or 65536 * loWord(iHigh)
+        ' inside Integer range. The low word is masked, so a negative X does not set the high bits.
+        Return (loWord(iLow) And &HFFFF&) Or 65536 * loWord(iHigh)
 
     End Function
     ''' <summary>

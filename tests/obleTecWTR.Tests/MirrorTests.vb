@@ -10,7 +10,8 @@ Imports obleTec.WTR
 ''' <summary>
 ''' The mirror job of 009 through frmMain and its panels, against a web server on 127.0.0.1 that
 ''' the fixture starts (HttpListener): a page that links to files of several kinds, relative,
-''' from the server root, bare, absolute and with a query, and to one file that is missing.
+''' from the server root, bare, absolute and with a query, and to one file that is missing; a page
+''' that links to an address without extension and to a folder.
 ''' </summary>
 <TestFixture>
 Public Class MirrorTests
@@ -39,7 +40,10 @@ Public Class MirrorTests
                                          New String() {"/site/style.css", "css"},
                                          New String() {"/data/table.csv", "a,b"},
                                          New String() {"/site/script.js", "js"},
-                                         New String() {"/data/readme.txt", "second readme"}}
+                                         New String() {"/data/readme.txt", "second readme"},
+                                         New String() {"/site/plain.html", "<a href=""files/readme"">no dot</a> <a href=""docs/"">folder</a>"},
+                                         New String() {"/site/files/readme", "readme without dot"},
+                                         New String() {"/site/docs/", "docs index"}}
             mFiles(objPair(0)) = Text.Encoding.ASCII.GetBytes(objPair(1))
         Next
         mServer = New HttpListener()
@@ -85,6 +89,33 @@ Public Class MirrorTests
                 End Sub)
         End While
     End Sub
+
+    ''' <summary>
+    ''' A server of one request on a port of its own, which sends a chunk of 1000 bytes and breaks
+    ''' the connection off before the last chunk. Returns the address of its page.
+    ''' </summary>
+    Private Function startBrokenServer() As String
+        Dim objListener As New TcpListener(IPAddress.Loopback, 0)
+        objListener.Start()
+        Dim objThread As New Thread(
+            Sub()
+                Using objClient As TcpClient = objListener.AcceptTcpClient()
+                    Dim objStream As NetworkStream = objClient.GetStream()
+                    Dim objReader As New StreamReader(objStream)
+                    While objReader.ReadLine() <> ""
+                    End While
+                    Dim bufHead() As Byte = Text.Encoding.ASCII.GetBytes("HTTP/1.1 200 OK" & vbCrLf & "Transfer-Encoding: chunked" & vbCrLf & vbCrLf & "3e8" & vbCrLf)
+                    objStream.Write(bufHead, 0, bufHead.Length)
+                    objStream.Write(New Byte(999) {}, 0, 1000)
+                    objStream.Write(New Byte() {13, 10}, 0, 2)
+                    Thread.Sleep(200)
+                End Using
+                objListener.Stop()
+            End Sub)
+        objThread.IsBackground = True
+        objThread.Start()
+        Return "http://127.0.0.1:" & CType(objListener.LocalEndpoint, IPEndPoint).Port.ToString() & "/broken.html"
+    End Function
 
     <OneTimeTearDown>
     Public Sub stopServer()
@@ -138,36 +169,37 @@ Public Class MirrorTests
 
     ''' <summary>
     ''' From the URI panel through root download, analysis and content selection, to the
-    ''' destination panel, which is left shown.
+    ''' destination panel, which is left shown. Without arguments the page is /site/page.html with
+    ''' its seven links.
     ''' </summary>
-    Private Sub walkToDestination()
+    Private Sub walkToDestination(Optional ByVal iPage As String = "/site/page.html", Optional ByVal iLinks() As String = Nothing)
+        If iLinks Is Nothing Then iLinks = New String() {mBase & "/site/files/readme.txt", mBase & "/img/logo.png",
+                                                         mBase & "/site/style.css", mBase & "/data/table.csv",
+                                                         mBase & "/site/script.js", mBase & "/data/readme.txt",
+                                                         mBase & "/site/missing.pdf"}
         Dim frmURI As frmURISelect = panel(Of frmURISelect)()
         frmURI.txtURI.Text = "not a URL"
         Assert.IsFalse(gFrmMain.butNext.Enabled, "Next stays off for a malformed URL")
-        frmURI.txtURI.Text = mBase & "/site/page.html"
+        frmURI.txtURI.Text = mBase & iPage
         clickNext()
 
         Dim frmRoot As frmRootDownload = panel(Of frmRootDownload)()
         waitFor(Function() frmRoot.lnkStatus.Text = "Download complete.", "the root download")
-        Assert.AreEqual(mFiles("/site/page.html"), File.ReadAllBytes(frmRoot.properties("filename").ToString()))
+        Assert.AreEqual(mFiles(iPage), File.ReadAllBytes(frmRoot.properties("filename").ToString()))
         clickNext()
 
         Dim frmAnalyze As frmAnalyzeRoot = panel(Of frmAnalyzeRoot)()
         frmAnalyze.butDefault.PerformClick()
         frmAnalyze.butAnalyze.PerformClick()
-        CollectionAssert.AreEqual(New String() {mBase & "/site/files/readme.txt", mBase & "/img/logo.png",
-                                                mBase & "/site/style.css", mBase & "/data/table.csv",
-                                                mBase & "/site/script.js", mBase & "/data/readme.txt",
-                                                mBase & "/site/missing.pdf"},
-                                  CType(frmAnalyze.properties("availablecontent"), ArrayList))
+        CollectionAssert.AreEqual(iLinks, CType(frmAnalyze.properties("availablecontent"), ArrayList))
         clickNext()
 
         Dim frmSelect As frmContentSelect = panel(Of frmContentSelect)()
-        Assert.AreEqual(7, frmSelect.lvwItems.Items.Count)
+        Assert.AreEqual(iLinks.Length, frmSelect.lvwItems.Items.Count)
         Assert.IsFalse(gFrmMain.butNext.Enabled)
         frmSelect.txtRegEx.Text = "()"
         frmSelect.ctxAnalyzeSelect.PerformClick()
-        Assert.AreEqual(7, frmSelect.lvwItems.CheckedItems.Count)
+        Assert.AreEqual(iLinks.Length, frmSelect.lvwItems.CheckedItems.Count)
         clickNext()
     End Sub
 
@@ -244,6 +276,33 @@ Public Class MirrorTests
         End Try
     End Sub
 
+    ''' <summary>
+    ''' An address whose last segment has no dot is stored under that segment, a folder address
+    ''' under the name Download, both without extension (Windows drops the trailing dot of the
+    ''' name; Linux keeps it).
+    ''' </summary>
+    <Test>
+    Public Sub mirrorsAddressesWithoutExtensionAndFolders()
+        startProgram()
+        Try
+            clickNext()
+            walkToDestination("/site/plain.html", New String() {mBase & "/site/files/readme", mBase & "/site/docs/"})
+            Dim strFolder As String = Path.Combine(mDir, "plain")
+            Directory.CreateDirectory(strFolder)
+            Dim frmDest As frmDestination = panel(Of frmDestination)()
+            frmDest.rbnFolder.Checked = True
+            frmDest.txtDestFolder.Text = strFolder
+            frmDest.cbxUniqueDir.Checked = False
+            frmDest.cbxOriginalNames.Checked = True
+            clickNext()
+            confirmAndDownload(strFolder)
+            Assert.AreEqual("readme without dot", File.ReadAllText(Path.Combine(strFolder, "readme.")))
+            Assert.AreEqual("docs index", File.ReadAllText(Path.Combine(strFolder, "Download.")))
+        Finally
+            stopProgram()
+        End Try
+    End Sub
+
     <Test>
     Public Sub startWithWebmirrorArgumentGoesOnFromTheURL()
         startProgram("webmirror:" & mBase & "/site/page.html")
@@ -271,6 +330,15 @@ Public Class MirrorTests
             waitFor(Function() frmRoot.lnkStatus.Text = "Error", "the failure")
             Assert.IsInstanceOf(Of WebException)(frmRoot.lnkStatus.Tag)
             Assert.IsFalse(gFrmMain.butNext.Enabled)
+
+            ' A download that breaks off is an error too, and the partial file is let go.
+            gFrmMain.butBack.PerformClick()
+            panel(Of frmURISelect)().txtURI.Text = startBrokenServer()
+            clickNext()
+            waitFor(Function() frmRoot.lnkStatus.Text = "Error", "the broken download")
+            Using objPartial As New FileStream(frmRoot.properties("filename").ToString(), FileMode.Open, FileAccess.ReadWrite, FileShare.None)
+                Assert.AreEqual(1000, objPartial.Length)
+            End Using
 
             gFrmMain.butBack.PerformClick()
             panel(Of frmURISelect)().txtURI.Text = mBase & "/slow.html"
