@@ -143,8 +143,8 @@ L0:
     End Sub
 
     ''' <summary>
-    ''' Each attribute handler below assigns Attributes outright. That replaces every flag on the
-    ''' file with the single one chosen, rather than adding to the existing set.
+    ''' Each attribute handler below up to Dev_Click assigns Attributes outright. That replaces every
+    ''' flag on the file with the single one chosen, rather than adding to the existing set.
     ''' </summary>
     Private Sub Nor_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Nor.Click
         On Error GoTo L0
@@ -234,13 +234,19 @@ L0:
                      "Critical error!")
     End Sub
 
+    Private Declare Function DeviceIoControl Lib "kernel32.dll" (ByVal hDevice As Microsoft.Win32.SafeHandles.SafeFileHandle, ByVal dwIoControlCode As Integer, ByRef lpInBuffer As Short, ByVal nInBufferSize As Integer, ByVal lpOutBuffer As IntPtr, ByVal nOutBufferSize As Integer, ByRef lpBytesReturned As Integer, ByVal lpOverlapped As IntPtr) As Boolean
+
     ''' <summary>
-    ''' Only the error message differs from the other attribute handlers.
+    ''' Windows sets neither Compressed nor Encrypted as an attribute: these two ask the file system to
+    ''' compress or encrypt the file, which keeps its other flags. Where it cannot, the error box shows.
     ''' </summary>
     Private Sub Comp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Comp.Click
         On Error GoTo L0
-        Dim MysysFileInfo As New System.IO.FileInfo(str)
-        MysysFileInfo.Attributes = FileAttributes.Compressed
+        ' FSCTL_SET_COMPRESSION (&H9C040) with COMPRESSION_FORMAT_DEFAULT (1).
+        Dim MysysFile As New FileStream(str, FileMode.Open, FileAccess.ReadWrite)
+        Dim Done As Boolean = DeviceIoControl(MysysFile.SafeFileHandle, &H9C040, 1, 2, IntPtr.Zero, 0, 0, IntPtr.Zero)
+        MysysFile.Close()
+        If Not Done Then GoTo L0
         CheckAttribute()
         Exit Sub
 L0:
@@ -252,7 +258,7 @@ L0:
     Private Sub Enc_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Enc.Click
         On Error GoTo L0
         Dim MysysFileInfo As New System.IO.FileInfo(str)
-        MysysFileInfo.Attributes = FileAttributes.Encrypted
+        MysysFileInfo.Encrypt()
         CheckAttribute()
         Exit Sub
 L0:
@@ -275,7 +281,8 @@ L0:
             Case "FromRegistry"
                 ' This depends on the StartUp list layout: name in the first column, value in
                 ' column 1, registry location in column 2. Note the argument order DeleteStartUp
-                ' expects: value, location, name.
+                ' expects: value, location, name. With no row selected there is nothing to delete.
+                If ListW.SelectedItems.Count = 0 Then Exit Sub
                 Value = ListW.SelectedItems(0).SubItems(1).Text.ToString
                 RegStr = ListW.SelectedItems(0).SubItems(2).Text.ToString
                 Name = ListW.SelectedItems(0).Text.ToString

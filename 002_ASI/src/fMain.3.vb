@@ -68,6 +68,12 @@ Partial Public Class fMain
         RegAU = Registry.LocalMachine.OpenSubKey("SOFTWARE\Policies\Microsoft\Windows\WindowsUpdate\AU", False)
         RegWU = Registry.LocalMachine.OpenSubKey("SOFTWARE\Policies\Microsoft\Windows\WindowsUpdate", False)
         RegAUState = Registry.LocalMachine.OpenSubKey("SOFTWARE\Microsoft\Windows\CurrentVersion\WindowsUpdate\Auto Update", False)
+        ' Without the Auto Update state key (which is also the fallback below) there is nothing to list.
+        If RegAUState Is Nothing Then
+            ProBar.Value = ProBar.Maximum
+            Me.Cursor = Cursors.Default
+            Exit Sub
+        End If
         ' When no policy keys exist, the values are read from the Auto Update state key instead.
         ' WUServer then comes from that key too.
         If RegAU Is Nothing Then RegAU = RegAUState
@@ -102,7 +108,9 @@ Partial Public Class fMain
 
         LWL = ListW.Items.Add("Auto Update Next Run", 106)
         AUSchedInDay = RegAUState.GetValue("LastWaitTimeout", "Null")
-        LWL.SubItems.Add(CStr(CDate(AUSchedInDay)))
+        ' An absent value shows as the placeholder; a date is shown in this culture's form.
+        If IsDate(AUSchedInDay) Then AUSchedInDay = CStr(CDate(AUSchedInDay))
+        LWL.SubItems.Add(AUSchedInDay)
 
         ProBar.Value += 1
 
@@ -139,6 +147,12 @@ Partial Public Class fMain
         ProBar.Value = 0
         ' here (Windows 2000+ only) you can get information about installed updates and patches
         QFEKey = Registry.LocalMachine.OpenSubKey("SOFTWARE\Microsoft\Windows NT\CurrentVersion\HotFix", False)
+        ' Newer systems keep no HotFix key: then the list stays empty.
+        If QFEKey Is Nothing Then
+            ProBar.Value = ProBar.Maximum
+            Me.Cursor = Cursors.Default
+            Exit Sub
+        End If
         ' Each subkey adds exactly one step, so the bar ends at Maximum without overflowing.
         ProBar.Maximum = QFEKey.SubKeyCount
         For Each KeyName In QFEKey.GetSubKeyNames()

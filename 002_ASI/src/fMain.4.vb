@@ -24,7 +24,7 @@ Partial Public Class fMain
         Cursor = Cursors.WaitCursor
 
         ' The two columns only appear when ListW.View is Details. This method leaves View as it
-        ' is, so after siteUpdate has switched to LargeIcon, the table layout does not show.
+        ' is: the tree's selection sets Details before each page, after siteUpdate's LargeIcon too.
         ListW.Visible = True
         ' Items and columns are both cleared so that repeated calls do not pile up rows or add
         ' extra columns.
@@ -39,11 +39,10 @@ Partial Public Class fMain
         LWL = ListW.Items.Add("Screen Resolution", 75)
         Dim ASTR As String
 
-        ' VirtualScreen is the bounding rectangle of all monitors together. With two 1920x1080
-        ' monitors side by side, this shows "3840 by 1080 pixels", the same numbers as the next
-        ' row.
-        ASTR = System.Windows.Forms.SystemInformation.VirtualScreen.Width.ToString + " by " + _
-        System.Windows.Forms.SystemInformation.VirtualScreen.Height.ToString + " pixels"
+        ' The resolution is the primary monitor's. VirtualScreen, in the next rows, is the bounding
+        ' rectangle of all monitors together.
+        ASTR = System.Windows.Forms.SystemInformation.PrimaryMonitorSize.Width.ToString + " by " + _
+        System.Windows.Forms.SystemInformation.PrimaryMonitorSize.Height.ToString + " pixels"
         LWL.SubItems.Add(ASTR)
 
         LWL = ListW.Items.Add("Virtual Screen Size", 75)
@@ -367,7 +366,7 @@ Partial Public Class fMain
         ' Columns are left in place. LargeIcon view does not show them, but they reappear if View
         ' goes back to Details without a Columns.Clear.
         ListW.Items.Clear()
-        ' This View change persists. systInfo, OSInfo and UsingOS do not set View back.
+        ' This View change lasts until the tree's next selection, which sets Details again.
         ListW.View = View.LargeIcon
 
         ' Image index 0 is used for this single entry.

@@ -36,12 +36,13 @@ Partial Public Class fMain
 
     ''' <summary>
     ''' Environment.TickCount is a signed 32-bit count of milliseconds since the system started. For
-    ''' example, 90061000 ms splits into 1 day, 1 hour, 1 min and 1 sec.
+    ''' example, 90061000 ms splits into 1 day, 1 hour, 1 min and 1 sec. Past 24.9 days it turns
+    ''' negative: read as unsigned, it counts on to 49.7 days.
     ''' </summary>
     Public Sub UPTime()
-        Dim DayD As Integer, HourH As Integer, MinuM As Integer, SecsSecs As Integer
+        Dim DayD As Long, HourH As Integer, MinuM As Integer, SecsSecs As Integer
 
-        Dim MillSecze As Integer = Environment.TickCount
+        Dim MillSecze As Long = Environment.TickCount And &HFFFFFFFFL
 
         ' Int floors the floating division. Subtracting each whole unit leaves only the remainder
         ' for the next smaller unit.
@@ -289,6 +290,9 @@ Partial Public Class fMain
                             LWL = ListW.Items.Add(Ev.Entries.Item(i).EntryType.ToString, 82)
                         Case Is = EventLogEntryType.Warning
                             LWL = ListW.Items.Add(Ev.Entries.Item(i).EntryType.ToString, 84)
+                        ' Any other type (0 is the success type of older logs) gets a row of its own too.
+                        Case Else
+                            LWL = ListW.Items.Add(Ev.Entries.Item(i).EntryType.ToString, 85)
                     End Select
                     LWL.SubItems.Add(Ev.Entries.Item(i).TimeGenerated)
                     LWL.SubItems.Add(Ev.Entries.Item(i).Source)
@@ -434,8 +438,13 @@ Partial Public Class fMain
         If ListW.SelectedItems.Count = 0 Then Exit Sub
         PID = ListW.SelectedItems(0).SubItems(5).Text
         PROC = CType(Colection.Item(PID), Process)
-        ' A process that has ended since the list was read has no settings to show.
-        If PROC.HasExited Then Exit Sub
+        ' A process that has ended since the list was read has no settings to show, nor does the
+        ' Idle process or a protected one, which cannot be opened (access denied).
+        Try
+            If PROC.HasExited Then Exit Sub
+        Catch ex As System.ComponentModel.Win32Exception
+            Exit Sub
+        End Try
 
         ' All ten marks are cleared first, so only the states read below stay checked.
         P1.Checked = False
@@ -492,8 +501,13 @@ Partial Public Class fMain
         PROC = CType(Colection.Item(PID), Process)
 
         ' Setting PriorityClass changes the running process. The list is then reloaded so the
-        ' snapshot reflects the new value.
-        PROC.PriorityClass = Prio
+        ' snapshot reflects the new value. A process that has ended or is protected is left as it is.
+        Try
+            PROC.PriorityClass = Prio
+        Catch ex As Exception
+            Cursor = Cursors.Default
+            MsgBox("Could not set the priority of this process!", MsgBoxStyle.Critical, "Fatal Error")
+        End Try
         ProBar.Value = ProBar.Maximum
         LoadProcesses()
         Cursor = Cursors.Default
@@ -507,7 +521,12 @@ Partial Public Class fMain
         PID = ListW.SelectedItems(0).SubItems(5).Text
         PROC = CType(Colection.Item(PID), Process)
 
-        PROC.PriorityBoostEnabled = PrioBoo
+        Try
+            PROC.PriorityBoostEnabled = PrioBoo
+        Catch ex As Exception
+            Cursor = Cursors.Default
+            MsgBox("Could not set the priority boost of this process!", MsgBoxStyle.Critical, "Fatal Error")
+        End Try
         ProBar.Value = ProBar.Maximum
         LoadProcesses()
         Cursor = Cursors.Default
@@ -554,12 +573,20 @@ Partial Public Class fMain
         For Each CurProcess In AllProcess
             ProBar.Value += 1
             ' Mono reads a process's name and times when asked, not with the list: one that has ended since is left out.
-            If CurProcess.HasExited Then Continue For
+            ' The Idle process and protected ones cannot be opened (access denied): they are listed without a start time.
+            Try
+                If CurProcess.HasExited Then Continue For
+            Catch ex As System.ComponentModel.Win32Exception
+            End Try
             Colection.Add(CurProcess, CStr(CurProcess.Id), Nothing, Nothing)
             LWL = ListW.Items.Add(CStr(CurProcess.ProcessName), 54)
             LWL.SubItems.Add(CStr(CurProcess.MainWindowTitle))
             LWL.SubItems.Add(CStr(CurProcess.Responding))
-            LWL.SubItems.Add(CStr(CurProcess.StartTime))
+            Try
+                LWL.SubItems.Add(CStr(CurProcess.StartTime))
+            Catch ex As System.ComponentModel.Win32Exception
+                LWL.SubItems.Add("")
+            End Try
 
             IntMem = CInt(CurProcess.WorkingSet \ 1024)
             StrMem = CStr(IntMem) & " K"

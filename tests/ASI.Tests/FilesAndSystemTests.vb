@@ -123,6 +123,28 @@ Public Class FilesAndSystemTests
     End Sub
 
     <Test>
+    Public Sub CompressAndEncryptSayWhenTheFileSystemCannotAndKeepTheFilesAttributes()
+        Dim f = Path.Combine(dir, "keep.txt")
+        File.WriteAllText(f, "0123456789")
+        File.SetAttributes(f, FileAttributes.ReadOnly)
+        OnDialog(Sub(d) Click(d, "Cancel"))
+        Page("File Info")
+        form.PathTex.Text = f
+        form.ButLoad.PerformClick()
+        ' This file system neither compresses nor encrypts a file: each item says so, and the file stays as it was.
+        For Each item In {form.Comp, form.Enc}
+            Dim caption As String = Nothing
+            OnDialog(Sub(d)
+                         caption = d.Text
+                         d.Close()
+                     End Sub)
+            item.PerformClick()
+            Assert.That(caption, Iz.EqualTo("Critical error!"), item.Text)
+            Assert.That(File.GetAttributes(f), Iz.EqualTo(FileAttributes.ReadOnly), item.Text)
+        Next
+    End Sub
+
+    <Test>
     Public Sub FolderInfoShowsTheTypedFolderItsParentAndRoot()
         Dim sub1 = Path.Combine(dir, "reports")
         Directory.CreateDirectory(sub1)
@@ -171,6 +193,17 @@ Public Class FilesAndSystemTests
     <Test>
     Public Sub FileTypesListEachExtensionWithItsTypeAndContentType()
         Assert.That(Page("File Types"), Has.Member(".asitest|ASI Test Document|text/x-asi"))
+    End Sub
+
+    <Test>
+    Public Sub AutoUpdateAndQfeUpdatesShowAStoreWithoutTheirKeysAsEmpty()
+        ' This store holds no Windows Update policy, no Auto Update state and no HotFix key.
+        Assert.That(Page("Auto Update"), Iz.Empty)
+        Assert.That(Page("QFE - Updates"), Iz.Empty)
+        ' A state key without LastWaitTimeout: the next run shows the placeholder.
+        Registry.LocalMachine.CreateSubKey("SOFTWARE\Microsoft\Windows\CurrentVersion\WindowsUpdate\Auto Update").SetValue("AUState", 2)
+        Dim r = Page("Auto Update")
+        Assert.That({Value(r, "Auto Update State"), Value(r, "Auto Update Next Run")}, Iz.EqualTo({"Detect Pending", "Null"}))
     End Sub
 
     <Test>

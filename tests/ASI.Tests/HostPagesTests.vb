@@ -295,6 +295,22 @@ Public Class HostPagesTests
     End Sub
 
     <Test>
+    Public Sub EventViewerListsAnEntryOfAnotherTypeInARowOfItsOwn()
+        ' Type 0, the success type of older logs, is none of the five types that .NET names.
+        Dim entry = Path.Combine(dir, "eventlog", "Application", "4.log")
+        File.WriteAllText(entry, String.Join(vbLf, {"InstanceID: 7036", "EntryType: 0", "Source: Service Control Manager", "Category: 0",
+                                                     "TimeGenerated: 20261215191636500", "ReplacementStrings: 1", "Started." & Chr(0)}))
+        Try
+            Dim r = Page("Application")
+            Assert.That(r.Length, Iz.EqualTo(4))
+            Assert.That(r.Select(Function(x) x.Split("|"c).Length).Distinct(), Iz.EqualTo({8}))
+            Assert.That({r(3).Split("|"c)(0), r(3).Split("|"c)(2)}, Iz.EqualTo({"0", "Service Control Manager"}))
+        Finally
+            File.Delete(entry)
+        End Try
+    End Sub
+
+    <Test>
     Public Sub ProcessesStartSetPriorityShowMoreAndEnd()
         ' New Process starts the chosen program.
         Dim script = Path.Combine(dir, "new.sh")
@@ -352,6 +368,37 @@ Public Class HostPagesTests
     End Sub
 
     <Test>
+    Public Sub PriorityItemsSetTheirOwnClassAndSayWhenTheProcessHasEnded()
+        Dim sleeper = Process.Start("sleep", "60")
+        Try
+            Page("Processes")
+            Dim pick = Sub() form.ListW.Items.Cast(Of ListViewItem)().First(Function(i) i.SubItems(5).Text = CStr(sleeper.Id)).Selected = True
+            Dim items = {form.P2, form.P6, form.P4}
+            Dim classes = {ProcessPriorityClass.High, ProcessPriorityClass.Idle, ProcessPriorityClass.Normal}
+            For i = 0 To items.Length - 1
+                pick()
+                items(i).PerformClick()
+                sleeper.Refresh()
+                Assert.That(sleeper.PriorityClass, Iz.EqualTo(classes(i)), items(i).Text)
+            Next
+            ' The selected process ends before an item is picked: the program says so and goes on.
+            pick()
+            sleeper.Kill()
+            sleeper.WaitForExit()
+            Dim message As String = Nothing
+            OnDialog(Sub(m)
+                         message = MessageText(m)
+                         Click(m, "OK")
+                     End Sub)
+            form.P2.PerformClick()
+            Assert.That(message, Iz.EqualTo("Could not set the priority of this process!"))
+            Assert.That(RowsOf(form.ListW), Has.None.EndsWith("|" & sleeper.Id))
+        Finally
+            If Not sleeper.HasExited Then sleeper.Kill()
+        End Try
+    End Sub
+
+    <Test>
     Public Sub ProgramsComponentsAndUpdatesComeFromTheRegistry()
         Dim r = Page("Installed Programs")
         Assert.That(r, Has.Member("7-Zip 4.42|4.42|Igor Pavlov|C:\Program Files\7-Zip\Uninstall.exe"))
@@ -387,6 +434,13 @@ Public Class HostPagesTests
         form.UNi1.PerformClick()
         Assert.That(Registry.CurrentUser.OpenSubKey("Software\Microsoft\Windows\CurrentVersion\Run").GetValue("tool.exe"), Iz.Null)
         Assert.That(RowsOf(form.ListW), Has.None.StartsWith("tool.exe|"))
+    End Sub
+
+    <Test>
+    Public Sub DeleteStartUpWithNoRowSelectedLeavesTheList()
+        Dim r = Page("StartUp")
+        form.UNi1.PerformClick()
+        Assert.That(RowsOf(form.ListW), Iz.EqualTo(r))
     End Sub
 
     <Test>
