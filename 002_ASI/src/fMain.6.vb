@@ -91,9 +91,9 @@ Partial Public Class fMain
             ProBar.Value += 1
 
             LWL = ListW.Items.Add("Parent Folder", 17)
-            ' Parent is Nothing when the chosen folder is a drive root, so this line and the
-            ' Parent Folder Info rows require a folder below a root.
-            LWL.SubItems.Add(dirInfo.Parent.Name.ToString)
+            ' Parent is Nothing when the chosen folder is a drive root: this line and the Parent
+            ' Folder Info rows are then left empty.
+            LWL.SubItems.Add(dirInfo.Parent?.Name.ToString)
             ProBar.Value += 1
 
             LWL = ListW.Items.Add("Root Folder", 17)
@@ -105,19 +105,19 @@ Partial Public Class fMain
             LWL = ListW.Items.Add("Parent Folder Info")
 
             LWL = ListW.Items.Add("Folder Name", 17)
-            LWL.SubItems.Add(dirInfo.Parent.Name.ToString)
+            LWL.SubItems.Add(dirInfo.Parent?.Name.ToString)
             ProBar.Value += 1
 
             LWL = ListW.Items.Add("Creation Time", 17)
-            LWL.SubItems.Add(dirInfo.Parent.CreationTime.ToString)
+            LWL.SubItems.Add(dirInfo.Parent?.CreationTime.ToString)
             ProBar.Value += 1
 
             LWL = ListW.Items.Add("Last Access Time", 17)
-            LWL.SubItems.Add(dirInfo.Parent.LastAccessTime.ToString)
+            LWL.SubItems.Add(dirInfo.Parent?.LastAccessTime.ToString)
             ProBar.Value += 1
 
             LWL = ListW.Items.Add("Last Write Time", 17)
-            LWL.SubItems.Add(dirInfo.Parent.LastWriteTime.ToString)
+            LWL.SubItems.Add(dirInfo.Parent?.LastWriteTime.ToString)
             ProBar.Value += 1
 
             LWL = ListW.Items.Add("")
@@ -258,11 +258,16 @@ Partial Public Class fMain
     End Sub
 
     Private Sub OpenFolder()
+        ' Column 1 of the selected row is taken as the path. With no selected row, or a row
+        ' without a second column, nothing is opened; a value that is no folder is reported.
+        If ListW.SelectedItems.Count = 0 OrElse ListW.SelectedItems.Item(0).SubItems.Count < 2 Then Exit Sub
         Me.Cursor = Cursors.WaitCursor
-        ' Column 1 of the selected row is taken as the path. There must be a selected row that has
-        ' a second column. Heading and blank rows such as "Folder Info" have none, so
-        ' SubItems.Item(1) throws for them.
         Dim gut As String = ListW.SelectedItems.Item(0).SubItems.Item(1).Text
+        If Not Directory.Exists(gut) Then
+            Me.Cursor = Cursors.Default
+            MsgBox("Could not find folder path!", MsgBoxStyle.Critical, "Critical error!")
+            Exit Sub
+        End If
         Dim f As Process = Process.Start(gut)
         ' This only marks the action as done. Maximum is left as the current view set it.
         ProBar.Value = ProBar.Maximum
@@ -282,10 +287,9 @@ Partial Public Class fMain
         Dim dirInfo As New System.IO.DirectoryInfo(MainDisk & "Documents and Settings\")
         Dim File As String
 
-        ' This runs before the Select Case for every w, so "Documents and Settings" must exist
-        ' under MainDisk even for "Common" and "Other". Otherwise GetDirectories throws before the
-        ' list is touched.
-        Dim FracSubDir As System.IO.DirectoryInfo() = dirInfo.GetDirectories
+        ' Only "User" lists the subfolders: "Common" and "Other" need no "Documents and Settings"
+        ' under MainDisk.
+        Dim FracSubDir As System.IO.DirectoryInfo() = If(w = "User", dirInfo.GetDirectories, Nothing)
 
         With Me
             ListW.Visible = True

@@ -135,7 +135,7 @@ Partial Public Class fMain
 		Try
 			OFD = New System.Windows.Forms.OpenFileDialog
 			OFD.Filter = "All Files (*.exe*)|*.exe*"
-			If OFD.ShowDialog() = Windows.Forms.DialogResult.OK Then RO = OFD.FileName
+			If OFD.ShowDialog() = Windows.Forms.DialogResult.OK Then RO = OFD.FileName Else Exit Try
 			NI = New FileInfo(RO)
 			' The file name is the value name and the full path is its data. SetValue overwrites
 			' an existing value with the same name.
@@ -214,12 +214,12 @@ Partial Public Class fMain
 			.Add("StartUp Path", 400, HorizontalAlignment.Left)
 		End With
 		
-		Dim RKLM As RegistryKey = Registry.LocalMachine.OpenSubKey("Software\Microsoft\Windows\CurrentVersion\Run", True)
+		Dim RKLM As RegistryKey = Registry.LocalMachine.OpenSubKey("Software\Microsoft\Windows\CurrentVersion\Run")
 		Dim RKCU As RegistryKey = Registry.CurrentUser.OpenSubKey("Software\Microsoft\Windows\CurrentVersion\Run", True)
 		Dim RKU As RegistryKey = Registry.Users.OpenSubKey("Software\Microsoft\Windows\CurrentVersion\Run", True)
 		Dim RKCUO As RegistryKey = Registry.CurrentUser.OpenSubKey("Software\Microsoft\Windows\CurrentVersion\RunOnce", True)
-		Dim RKLMO As RegistryKey = Registry.LocalMachine.OpenSubKey("Software\Microsoft\Windows\CurrentVersion\RunOnce", True)
-		Dim RKLMEO As RegistryKey = Registry.LocalMachine.OpenSubKey("Software\Microsoft\Windows\CurrentVersion\RunOnceEx", True)
+		Dim RKLMO As RegistryKey = Registry.LocalMachine.OpenSubKey("Software\Microsoft\Windows\CurrentVersion\RunOnce")
+		Dim RKLMEO As RegistryKey = Registry.LocalMachine.OpenSubKey("Software\Microsoft\Windows\CurrentVersion\RunOnceEx")
 		
 		Dim L1, L2, L3, L4, L5, L6 As Long
 		Dim ER3, ER4, ER5, ER6, ER7, ER8 As System.Exception
@@ -336,9 +336,9 @@ Partial Public Class fMain
 			Try
 				objMePa = DObj.GetMethodParameters("Create")
 				objMePa("Path") = path
-				' The share name is the full folder path, so the same folder cannot be shared
-				' twice under this name.
-				objMePa("Name") = path
+				' The share name is the folder's name: a full path, with its colon and
+				' backslashes, is no valid share name.
+				objMePa("Name") = _folder.Name
 				' In Win32_Share.Create, type 0 is a disk drive share. A null MaximumAllowed
 				' leaves the user limit unset.
 				objMePa("Type") = 0 'disk
@@ -347,7 +347,14 @@ Partial Public Class fMain
 				
 				objMe = DObj.InvokeMethod("Create", objMePa, Nothing)
 				_folder.Refresh()
-				MsgBox("This Folder is now Shared!", 64, "Making New Share is Completed!")
+				' ReturnValue 0 is success; any other code (2 access denied, 9 invalid name, 22
+				' duplicate share ...) means that nothing was shared.
+				If Convert.ToInt32(objMe("ReturnValue")) = 0 Then
+					MsgBox("This Folder is now Shared!", 64, "Making New Share is Completed!")
+				Else
+					Cursor = System.Windows.Forms.Cursors.Default
+					MsgBox("This Folder could not be shared! (Error " & objMe("ReturnValue").ToString & ")", 16, "Making New Share")
+				End If
 			Catch ex As Exception
 				Cursor = System.Windows.Forms.Cursors.Default
 				MsgBox(ex.ToString, 16, "Making New Share")

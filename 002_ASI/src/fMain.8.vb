@@ -137,7 +137,8 @@ Partial Public Class fMain
             Next
             Return IPFormat
         Catch ex As Exception
-            Return IPFormat
+            ' A part that is no number (an IPv6 address, say): the address is shown as given.
+            Return IP
         End Try
 
     End Function

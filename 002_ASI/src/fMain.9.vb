@@ -62,7 +62,8 @@ Partial Public Class fMain
             Case "OperatingSystem"
 
                 ' pbm must be at least 9, one per row. A property holding Nothing makes .ToString
-                ' throw, and nothing in this case catches it.
+                ' throw, and nothing in this case catches it; CSDVersion is Nothing where no service
+                ' pack is installed, and its row is then left empty.
                 ProBar.Maximum = pbm
 
                 LWL = ListW.Items.Add("Operating System", 36)
@@ -70,7 +71,7 @@ Partial Public Class fMain
                 ProBar.Value += 1
 
                 LWL = ListW.Items.Add("Service pack", 36)
-                LWL.SubItems.Add(CStr(MOCL.Current.Properties("CSDVersion").Value.ToString))
+                LWL.SubItems.Add(CStr(MOCL.Current.Properties("CSDVersion").Value))
                 ProBar.Value += 1
 
                 LWL = ListW.Items.Add("Computer Name", 36)
@@ -198,7 +199,8 @@ Partial Public Class fMain
                 ProBar.Value += 1
 
                 LWL = ListW.Items.Add("L2 Cache Speed", 101)
-                LWL.SubItems.Add(MOCL.Current.Properties("L2CacheSpeed").Value.ToString & " MHz")
+                ' Many processors report no L2 cache speed (Nothing).
+                LWL.SubItems.Add(If(MOCL.Current.Properties("L2CacheSpeed").Value Is Nothing, "Unknown", MOCL.Current.Properties("L2CacheSpeed").Value.ToString & " MHz"))
                 ProBar.Value += 1
 
                 LWL = ListW.Items.Add("Description", 101)
@@ -258,7 +260,8 @@ Partial Public Class fMain
                 ProBar.Value += 1
 
                 Try
-                    ' A code outside 4 and 7 to 11 keeps the previous text.
+                    ' A code without words here (1 Other, 6 None, the newer sockets ...) is shown
+                    ' as its number.
                     UpgradeMethodString = MOCL.Current.Properties("UpgradeMethod").Value.ToString
 
                     Select Case UpgradeMethodString
@@ -274,6 +277,8 @@ Partial Public Class fMain
                             Strings = "370 Pin Socket"
                         Case 11
                             Strings = "Slot A"
+                        Case Else
+                            Strings = UpgradeMethodString
                     End Select
                 Catch e As Exception
                     Strings = "Unknown"
@@ -393,7 +398,7 @@ Partial Public Class fMain
                     LWL.SubItems.Add(String.Join(", ", CType(MO("Capabilities"), UInt16())))
 
                     LWL = ListW.Items.Add("Bytes Per Sector", 57)
-                    LWL.SubItems.Add(MO("BytesPerSector").ToString)
+                    LWL.SubItems.Add(CStr(MO("BytesPerSector")))
 
                     LWL = ListW.Items.Add("Caption", 57)
                     LWL.SubItems.Add(MO("Caption"))
@@ -429,13 +434,15 @@ Partial Public Class fMain
                     LWL.SubItems.Add(MO("PNPDeviceID"))
 
                     LWL = ListW.Items.Add("SCSIBus", 57)
-                    LWL.SubItems.Add(MO("SCSIBus").ToString)
+                    LWL.SubItems.Add(CStr(MO("SCSIBus")))
 
                     LWL = ListW.Items.Add("SCSI Logical Unit", 57)
-                    LWL.SubItems.Add(MO("SCSILogicalUnit").ToString)
+                    LWL.SubItems.Add(CStr(MO("SCSILogicalUnit")))
 
+                    ' A removable drive with no media reports no size, sector size or SCSI values:
+                    ' their rows stay empty.
                     LWL = ListW.Items.Add("Size", 57)
-                    LWL.SubItems.Add(MO("Size").ToString & " Bytes")
+                    LWL.SubItems.Add(If(MO("Size") Is Nothing, "", MO("Size").ToString & " Bytes"))
 
                     LWL = ListW.Items.Add("")
                     LWL.SubItems.Add("")
@@ -524,9 +531,9 @@ Partial Public Class fMain
                 For Each MO In MOC
                     ProBar.Value += 1
                     LWL = ListW.Items.Add(MO.Properties("Description").Value.ToString, 73)
-                    ' Only PointingType "2" is shown as Mouse. Every other value is shown as
+                    ' Only PointingType "3" is shown as Mouse. Every other value is shown as
                     ' Unknown.
-                    If (MO.Properties("PointingType").Value.ToString = "2") Then
+                    If (MO.Properties("PointingType").Value.ToString = "3") Then
                         Strings = "Mouse"
                     Else
                         Strings = "Unknown"
@@ -766,6 +773,8 @@ Partial Public Class fMain
             Case "FloppyDrive"
                 ' pbm must be at least 5, one per row.
                 ProBar.Maximum = pbm
+                ' A machine without a floppy drive has no instance to read: the list stays empty.
+                If MOC.Count = 0 Then Exit Select
 
                 ' Reads only the first floppy drive returned.
                 LWL = ListW.Items.Add("Name", 56)
@@ -794,6 +803,8 @@ Partial Public Class fMain
             Case "POTSModem"
                 ' pbm must be at least 4, one per row.
                 ProBar.Maximum = pbm
+                ' A machine without a modem has no instance to read: the list stays empty.
+                If MOC.Count = 0 Then Exit Select
 
                 LWL = ListW.Items.Add("Modem", 130)
                 ' Left caps the text at 100 characters. It returns the whole string when it is

@@ -57,6 +57,9 @@ Public Class frmMore
 
         Me.Text = "More about Process: " & A.ProcessName
 
+        ' A system or protected process (Idle, System) denies access to its module, priority,
+        ' handle and times: such a row is left without its value and the next one is read.
+        On Error Resume Next
         LWL = ListM.Items.Add("Main Module")
         LWL.SubItems.Add(A.MainModule.ModuleName)
         LWL = ListM.Items.Add("Priority Class")

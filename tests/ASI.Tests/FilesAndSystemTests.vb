@@ -134,6 +134,12 @@ Public Class FilesAndSystemTests
         Assert.That(r(2), Iz.EqualTo("Folder Path|" & sub1), "Open Folder reads the path from row 2")
         Assert.That(Value(r, "Parent Folder"), Iz.EqualTo(Path.GetFileName(dir)))
         Assert.That(Value(r, "Root Name"), Iz.EqualTo("/"))
+        ' A root has no parent: its rows stay empty.
+        form.PathTex.Text = "/"
+        form.ButLoad.PerformClick()
+        r = Rows()
+        Assert.That({Value(r, "Folder Path"), Value(r, "Parent Folder"), Value(r, "Root Name")}, Iz.EqualTo({"/", "", "/"}))
+        Assert.That(form.Cursor, Iz.EqualTo(Cursors.Default))
     End Sub
 
     <Test>
@@ -144,6 +150,30 @@ Public Class FilesAndSystemTests
         Assert.That(r(0), Iz.EqualTo("*User folder: alice*|" & root & "Documents and Settings\alice"))
         Assert.That(r.Count(Function(x) x.StartsWith("*User folder")), Iz.EqualTo(1), "All Users is not a user")
         Assert.That(Page("Other"), Has.Member("Fonts|" & root & "WINDOWS\Fonts"))
+    End Sub
+
+    <Test>
+    Public Sub SystemFoldersOpenNoRowWithoutAFolderAndListCommonAndOtherWithoutTheProfilesFolder()
+        ' A double-click on the blank row that closes a user's block says that there is no folder.
+        Page("User")
+        Dim caption As String = Nothing
+        OnDialog(Sub(d)
+                     caption = d.Text
+                     Click(d, "OK")
+                 End Sub)
+        form.ListW.Items(form.ListW.Items.Count - 1).Selected = True
+        GetType(Control).GetMethod("OnDoubleClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(form.ListW, {EventArgs.Empty})
+        Assert.That(caption, Iz.EqualTo("Critical error!"))
+        Assert.That(form.Cursor, Iz.EqualTo(Cursors.Default))
+
+        Dim profiles = Path.Combine(drive, "Documents and Settings")
+        Directory.Move(profiles, profiles & ".away")
+        Try
+            Assert.That(Page("Common"), Has.Member("Desktop|" & drive & "/Documents and Settings\All Users\Desktop"))
+            Assert.That(Page("Other"), Has.Member("Fonts|" & drive & "/WINDOWS\Fonts"))
+        Finally
+            Directory.Move(profiles & ".away", profiles)
+        End Try
     End Sub
 
     <Test>

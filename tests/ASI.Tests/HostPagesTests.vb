@@ -106,6 +106,25 @@ Public Class HostPagesTests
         Return doc.SelectSingleNode("/host/machine[1]/object[@class='" & cls & "'][property[@name='Name']='" & name & "']/property[@name='" & prop & "']").InnerText
     End Function
 
+    ' Runs check on the host state that edit makes of this machine's sample state, then puts the sample back.
+    Private Sub WithHost(ByVal edit As Action(Of XmlElement), ByVal check As Action)
+        Dim sample = File.ReadAllText(host)
+        Dim doc As New XmlDocument()
+        doc.Load(host)
+        edit(CType(doc.SelectSingleNode("/host/machine[1]"), XmlElement))
+        doc.Save(host)
+        Try
+            check()
+        Finally
+            File.WriteAllText(host, sample)
+        End Try
+    End Sub
+
+    ' The property name of the machine's first instance of cls.
+    Private Shared Function HostProperty(ByVal machine As XmlElement, ByVal cls As String, ByVal name As String) As XmlNode
+        Return machine.SelectSingleNode("object[@class='" & cls & "']/property[@name='" & name & "']")
+    End Function
+
     Private Function LastMore() As String()
         Return RowsOf(Application.OpenForms.OfType(Of ASI.frmMore)().Last().ListM)
     End Function
@@ -123,6 +142,23 @@ Public Class HostPagesTests
         Assert.That({Value(r, "Current Time Zone"), Value(r, "Daylight In Effect"), Value(r, "User Count")}, Iz.EqualTo({"60", "False", "3"}))
         Assert.That(Page("Motherboard Info"), Iz.EqualTo({"Primary Bus Type|PCI", "Secondary Bus Type|ISA", "System Name|PC01"}))
         Assert.That(Page("Ports"), Iz.EqualTo({"Serial Ports|2", "Parallel Ports|1", "Infrared Devices|0", "PCMCIA Ports|0", "USB Ports|2", "Firewire Ports|1"}))
+    End Sub
+
+    <Test>
+    Public Sub OsInfoAndCpuListTheValuesAMachineDoesNotReportOrNameInWords()
+        WithHost(Sub(m)
+                     ' No service pack installed, a processor with no L2 cache speed and upgrade method 49 (a newer socket).
+                     For Each p In {HostProperty(m, "Win32_OperatingSystem", "CSDVersion"), HostProperty(m, "Win32_Processor", "L2CacheSpeed")}
+                         p.ParentNode.RemoveChild(p)
+                     Next
+                     HostProperty(m, "Win32_Processor", "UpgradeMethod").InnerText = "49"
+                 End Sub,
+                 Sub()
+                     Assert.That(Page("OS Info").Take(3), Iz.EqualTo({"Operating System|Microsoft Windows XP Professional", "Service pack|", "Computer Name|PC01"}))
+                     Dim r = Page("CPU")
+                     Assert.That({Value(r, "L2 Cache Speed"), Value(r, "Voltage"), Value(r, "Upgrade Method")}, Iz.EqualTo({"Unknown", "3.3 Volts", "49"}))
+                     Assert.That(form.Cursor, Iz.EqualTo(Cursors.Default))
+                 End Sub)
     End Sub
 
     <Test>
@@ -154,10 +190,36 @@ Public Class HostPagesTests
     End Sub
 
     <Test>
+    Public Sub DrivePagesListAReaderWithoutMediaAndNothingWhereTheMachineHasNoFloppyOrModem()
+        WithHost(Sub(m)
+                     ' A card reader with no media reports no size, sector size or SCSI values.
+                     Dim reader = CType(m.SelectSingleNode("object[@class='Win32_DiskDrive']").CloneNode(True), XmlElement)
+                     For Each p In {"Size", "BytesPerSector", "SCSIBus", "SCSILogicalUnit"}
+                         reader.RemoveChild(reader.SelectSingleNode("property[@name='" & p & "']"))
+                     Next
+                     reader.SelectSingleNode("property[@name='Model']").InnerText = "USB Card Reader"
+                     m.AppendChild(reader)
+                     ' The floppy drive and the modem go to another machine: this one has none, and the classes stay known.
+                     For Each c In {"Win32_FloppyDrive", "Win32_POTSModem"}
+                         m.SelectSingleNode("following-sibling::machine[1]").AppendChild(m.SelectSingleNode("object[@class='" & c & "']"))
+                     Next
+                 End Sub,
+                 Sub()
+                     Dim r = Page("Physical Drives").SkipWhile(Function(x) x <> "Drive|USB Card Reader").ToArray()
+                     Assert.That({Value(r, "Bytes Per Sector"), Value(r, "SCSIBus"), Value(r, "SCSI Logical Unit"), Value(r, "Size"), r.Last()},
+                                 Iz.EqualTo({"", "", "", "", "|"}))
+                     Assert.That(Page("Floppy Drive"), Iz.Empty)
+                     Assert.That(Page("Modem"), Iz.Empty)
+                     Assert.That(form.Cursor, Iz.EqualTo(Cursors.Default))
+                 End Sub)
+    End Sub
+
+    <Test>
     Public Sub DevicePagesListEachDeviceWithItsTypeWords()
         Assert.That(Page("Monitor"), Iz.EqualTo({"1|Plug and Play Monitor"}))
-        ' Interfaces 4 and 162.
-        Assert.That(Page("Pointing Device"), Iz.EqualTo({"PS/2 Compatible Mouse|Mouse|3|PS/2", "HID-compliant mouse|Mouse|5|USB"}))
+        ' Pointing types 3 (a mouse) and 2 (unknown), interfaces 4 and 162.
+        WithHost(Sub(m) HostProperty(m, "Win32_PointingDevice", "PointingType").InnerText = "3",
+                 Sub() Assert.That(Page("Pointing Device"), Iz.EqualTo({"PS/2 Compatible Mouse|Mouse|3|PS/2", "HID-compliant mouse|Unknown|5|USB"})))
         Assert.That(Page("Keyboard"), Iz.EqualTo({"Name|Standard 101/102-Key or Microsoft Natural PS/2 Keyboard", "Caption|Enhanced (101- or 102-key)"}))
         Assert.That(Page("Sound Card"), Iz.EqualTo({"Realtek|Realtek AC97 Audio|Realtek AC97 Audio|OK"}))
         Assert.That(Page("Modem"), Iz.EqualTo({"Modem|Standard 56000 bps Modem", "Modem ID|0", "Modem Port|COM3", "Modem Type|MDMGEN56\0000"}))
@@ -221,7 +283,7 @@ Public Class HostPagesTests
         Dim [call] = doc.SelectSingleNode("/host/machine[1]/call[@class='Win32_Share'][@method='Create']")
         Assert.That([call], Iz.Not.Null)
         Assert.That({[call].SelectSingleNode("property[@name='Path']").InnerText, [call].SelectSingleNode("property[@name='Name']").InnerText,
-                     [call].SelectSingleNode("property[@name='Type']").InnerText}, Iz.EqualTo({folder, folder, "0"}))
+                     [call].SelectSingleNode("property[@name='Type']").InnerText}, Iz.EqualTo({folder, "share me", "0"}), "the share is named by the folder's name")
     End Sub
 
     <Test>
@@ -375,6 +437,20 @@ Public Class HostPagesTests
             "NvCplDaemon|Local Machine|Run|RUNDLL32.EXE C:\WINDOWS\system32\NvCpl.dll,NvStartup",
             "ctfmon.exe|Current User|Run|C:\WINDOWS\system32\ctfmon.exe", "Welcome|Current User|RunOnce|C:\WINDOWS\system32\welcome.exe /first",
             "Setup cleanup|Local Machine|RunOnce|C:\WINDOWS\system32\cleanup.exe /q", "Title|Local Machine|RunOnceEx|Installing updates"}))
+        ' Add, its file dialog cancelled: nothing is added and no message shows.
+        Dim shown As New List(Of String)
+        Dim answer As New Timer With {.Interval = 100}
+        AddHandler answer.Tick, Sub()
+                                    Dim d = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.Modal)
+                                    If d Is Nothing Then Return
+                                    shown.Add(d.Text)
+                                    Click(d, If(d.Controls.OfType(Of Button)().Any(Function(b) b.Text = "Cancel"), "Cancel", "OK"))
+                                End Sub
+        answer.Start()
+        form.UNi2.PerformClick()
+        answer.Dispose()
+        Assert.That(shown, Has.Count.EqualTo(1), "the file dialog alone")
+        Assert.That(RowsOf(form.ListW), Has.Length.EqualTo(6))
         Dim tool = Path.Combine(dir, "tool.exe")
         File.WriteAllText(tool, "")
         ChooseFile(tool)
