@@ -383,6 +383,8 @@ Partial Public Class fMain
     End Sub
 
     Private Sub MoreProcess()
+        ' With no row selected there is no process to show.
+        If ListW.SelectedItems.Count = 0 Then Exit Sub
         Dim PID As String
         Dim More As New frmMore
 
@@ -397,6 +399,7 @@ Partial Public Class fMain
     End Sub
 
     Private Sub PrcThreads()
+        If ListW.SelectedItems.Count = 0 Then Exit Sub
         Dim PID As String
         Dim More As New frmMore
 
@@ -411,6 +414,7 @@ Partial Public Class fMain
     End Sub
 
     Private Sub PrcModules()
+        If ListW.SelectedItems.Count = 0 Then Exit Sub
         Dim PID As String
         Dim More As New frmMore
 
@@ -493,6 +497,7 @@ Partial Public Class fMain
     End Sub
 
     Private Sub NewPriority(ByVal Prio As ProcessPriorityClass)
+        If ListW.SelectedItems.Count = 0 Then Exit Sub
         Cursor = Cursors.WaitCursor
         Dim PID As String
         Dim PROC As Process
@@ -514,6 +519,7 @@ Partial Public Class fMain
     End Sub
 
     Private Sub NewPriBoost(ByVal PrioBoo As Boolean)
+        If ListW.SelectedItems.Count = 0 Then Exit Sub
         Cursor = Cursors.WaitCursor
         Dim PID As String
         Dim PROC As Process
@@ -533,6 +539,7 @@ Partial Public Class fMain
     End Sub
 
     Private Sub NewPriRaEve(ByVal PrioBoo As Boolean)
+        If ListW.SelectedItems.Count = 0 Then Exit Sub
         Cursor = Cursors.WaitCursor
         Dim PID As String
         Dim PROC As Process
@@ -744,6 +751,7 @@ Partial Public Class fMain
 #Region "Services More"
 
     Private Sub MoreService()
+        If ListW.SelectedItems.Count = 0 Then Exit Sub
         Dim More As New frmMore
 
         More.Width = 500
@@ -758,6 +766,7 @@ Partial Public Class fMain
     End Sub
 
     Private Sub MoreDriver()
+        If ListW.SelectedItems.Count = 0 Then Exit Sub
         Dim More As New frmMore
 
         More.Width = 500

@@ -242,8 +242,8 @@ Partial Public Class fMain
                 Try
                     VoltageCaps = MOCL.Current.Properties("VoltageCaps").Value.ToString
 
-                    ' VoltageCaps is matched only as single values 1, 2 and 4. A combined value
-                    ' such as 3 (5 V and 3.3 V) matches no case.
+                    ' VoltageCaps is matched as single values 1, 2 and 4. A combined value such as
+                    ' 3 (5 V and 3.3 V) is shown as its number.
                     Select Case VoltageCaps
                         Case 1
                             Strings = "5 Volts"
@@ -251,6 +251,8 @@ Partial Public Class fMain
                             Strings = "3.3 Volts"
                         Case 4
                             Strings = "2.9 Volts"
+                        Case Else
+                            Strings = VoltageCaps
                     End Select
                 Catch e As Exception
                     Strings = "unknown"

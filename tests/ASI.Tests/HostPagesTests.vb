@@ -147,16 +147,18 @@ Public Class HostPagesTests
     <Test>
     Public Sub OsInfoAndCpuListTheValuesAMachineDoesNotReportOrNameInWords()
         WithHost(Sub(m)
-                     ' No service pack installed, a processor with no L2 cache speed and upgrade method 49 (a newer socket).
+                     ' No service pack installed, a processor with no L2 cache speed, upgrade method 49 (a newer socket) and
+                     ' voltage caps 3 (5 V and 3.3 V).
                      For Each p In {HostProperty(m, "Win32_OperatingSystem", "CSDVersion"), HostProperty(m, "Win32_Processor", "L2CacheSpeed")}
                          p.ParentNode.RemoveChild(p)
                      Next
                      HostProperty(m, "Win32_Processor", "UpgradeMethod").InnerText = "49"
+                     HostProperty(m, "Win32_Processor", "VoltageCaps").InnerText = "3"
                  End Sub,
                  Sub()
                      Assert.That(Page("OS Info").Take(3), Iz.EqualTo({"Operating System|Microsoft Windows XP Professional", "Service pack|", "Computer Name|PC01"}))
                      Dim r = Page("CPU")
-                     Assert.That({Value(r, "L2 Cache Speed"), Value(r, "Voltage"), Value(r, "Upgrade Method")}, Iz.EqualTo({"Unknown", "3.3 Volts", "49"}))
+                     Assert.That({Value(r, "L2 Cache Speed"), Value(r, "Voltage"), Value(r, "Upgrade Method")}, Iz.EqualTo({"Unknown", "3", "49"}))
                      Assert.That(form.Cursor, Iz.EqualTo(Cursors.Default))
                  End Sub)
     End Sub
@@ -513,10 +515,18 @@ Public Class HostPagesTests
     End Sub
 
     <Test>
-    Public Sub DeleteStartUpWithNoRowSelectedLeavesTheList()
+    Public Sub ActionsWithNoRowSelectedLeaveTheListAndOpenNothing()
         Dim r = Page("StartUp")
         form.UNi1.PerformClick()
         Assert.That(RowsOf(form.ListW), Iz.EqualTo(r))
+        Page("Processes")
+        For Each item In {form.But3, form.But4, form.But5}
+            item.PerformClick()
+        Next
+        form.P2.PerformClick()
+        Page("Drivers")
+        form.MenuItem2.PerformClick()
+        Assert.That(Application.OpenForms.OfType(Of ASI.frmMore)(), Iz.Empty)
     End Sub
 
     <Test>
