@@ -87,8 +87,8 @@ Public Class IEIntegrate
             oSubKEY = Registry.ClassesRoot.CreateSubKey("webmirror\DefaultIcon")
             oSubKEY.SetValue("", IOUtility.applicationPath() & "\webmirror.exe")
             oSubKEY = Registry.ClassesRoot.CreateSubKey("webmirror\Shell\Open\Command")
-            ' The quoted %1 passes the whole link, spaces included, as one argument.
-            oSubKEY.SetValue("", IOUtility.applicationPath() & "\webmirror.exe ""%1""")
+            ' The program's path and %1 are quoted, so each stays whole when it holds spaces.
+            oSubKEY.SetValue("", """" & IOUtility.applicationPath() & "\webmirror.exe"" ""%1""")
             Return True
         Catch
             Return False
@@ -120,7 +120,7 @@ Public Class IEIntegrate
             oKEY = Registry.ClassesRoot.OpenSubKey("webmirror\DefaultIcon")
             If Not oKEY.GetValue("", "").ToString = IOUtility.applicationPath() & "\webmirror.exe" Then Return False
             oKEY = Registry.ClassesRoot.OpenSubKey("webmirror\Shell\Open\Command")
-            If Not oKEY.GetValue("", "").ToString = IOUtility.applicationPath() & "\webmirror.exe ""%1""" Then Return False
+            If Not oKEY.GetValue("", "").ToString = """" & IOUtility.applicationPath() & "\webmirror.exe"" ""%1""" Then Return False
             Return True
         Catch
             Return False

@@ -47,8 +47,9 @@ Public Class INIFile
         ' Read the file contents into a buffer
         oBuffer = IOUtility.fileToByteArray(fileName)
 
-        ' Convert the buffer into a UNICODE string
-        oString = System.Text.Encoding.Unicode.GetString(oBuffer)
+        ' Convert the buffer into a string: UTF-16 when it starts with its byte order mark, as
+        ' the shipped file does, else ANSI, as the profile API writes a new file
+        oString = New IO.StreamReader(New IO.MemoryStream(oBuffer), System.Text.Encoding.Default, True).ReadToEnd()
 
         ' Split the string into lines
         oLines = Split(oString, vbCrLf)
@@ -84,8 +85,9 @@ Public Class INIFile
         ' Read the file contents into a buffer
         oBuffer = IOUtility.fileToByteArray(fileName)
 
-        ' Convert the buffer into a UNICODE string
-        oString = System.Text.Encoding.Unicode.GetString(oBuffer)
+        ' Convert the buffer into a string: UTF-16 when it starts with its byte order mark, as
+        ' the shipped file does, else ANSI, as the profile API writes a new file
+        oString = New IO.StreamReader(New IO.MemoryStream(oBuffer), System.Text.Encoding.Default, True).ReadToEnd()
 
         ' Split the string into lines
         oLines = Split(oString, vbCrLf)

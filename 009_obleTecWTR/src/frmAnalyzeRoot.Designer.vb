@@ -66,7 +66,7 @@ Partial Class frmAnalyzeRoot
         Me.txtRegEx.Name = "txtRegEx"
         Me.txtRegEx.Size = New System.Drawing.Size(336, 20)
         Me.txtRegEx.TabIndex = 6
-        Me.txtRegEx.Text = "href\s*=\s*(?:(?:\""(?<url>[^\""]*)\"")|(?<url>[^\s*] ))"
+        Me.txtRegEx.Text = "href\s*=\s*(?:(?:\""(?<url>[^\""]*)\"")|(?<url>[^\s>\""']+))"
         '
         'eprError
         '

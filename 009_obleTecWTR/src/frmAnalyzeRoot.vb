@@ -172,7 +172,7 @@ Public Class frmAnalyzeRoot
 
         ' Determine if a relative URL has been returned.
         If iAbsoluteMatch.IndexOf("/") <> -1 Then
-            If iAbsoluteMatch.StartsWith("http://") Then
+            If iAbsoluteMatch.ToLower.StartsWith("http://") OrElse iAbsoluteMatch.ToLower.StartsWith("https://") Then
                 ' Non relative URL.  No Change.
             ElseIf iAbsoluteMatch.StartsWith("/") Then
                 ' Relative URL starting with a "/".
@@ -197,9 +197,9 @@ Public Class frmAnalyzeRoot
             ' them into an empty string.
             Dim iAbsoluteUri As Uri = New Uri(iAbsoluteMatch)
             If iAbsoluteUri.Query.Length > 0 Then
-                ' The Query property includes the leading "?", so the whole query string is
-                ' removed.
-                iAbsoluteMatch = Replace(iAbsoluteUri.ToString, iAbsoluteUri.Query, "")
+                ' Everything from the "?" on is removed. The Query property keeps its escapes,
+                ' which ToString undoes, so the text is cut at the "?" instead.
+                iAbsoluteMatch = iAbsoluteUri.ToString.Substring(0, iAbsoluteUri.ToString.IndexOf("?"))
             End If
             ' Remove any ending back slash from the url.
             If iAbsoluteMatch.EndsWith("\") Then
@@ -238,7 +238,7 @@ Public Class frmAnalyzeRoot
         gWPrPlayer.fromBuffer(getBufferFromResource("obleTec.WTR.Windows XP Menu Command.wav"))
 
         ' Set default regular expression.
-        txtRegEx.Text = "href\s*=\s*(?:(?:\""(?<url>[^\""]*)\"")|(?<url>[^\s*] ))".ToString
+        txtRegEx.Text = "href\s*=\s*(?:(?:\""(?<url>[^\""]*)\"")|(?<url>[^\s>\""']+))".ToString
     End Sub
 
     Private Sub butAnalyze_Click(ByVal sender As System.Object, _

@@ -137,7 +137,7 @@ Public Class frmMain
             If getWindowsPlatform() = platformWindows.platformWindowsXP Then
                 If gINIConfig.GetString("advanced", "dropshadow", "False") = "True" Then
 
-                    cCp.ClassStyle = CS_DROPSHADOW
+                    cCp.ClassStyle = cCp.ClassStyle Or CS_DROPSHADOW
 
                 End If
             End If

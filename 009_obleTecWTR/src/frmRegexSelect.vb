@@ -105,10 +105,16 @@ Partial Public Class frmRegexSelect
     Private Sub cHDrDownloader_downloadComplete(ByVal oDownloadTag As Object, ByVal oFileName As String) Handles cHDrDownloader.downloadComplete
         If InvokeRequired Then Invoke(New httpDownloader.downloadCompleteEventHandler(AddressOf cHDrDownloader_downloadComplete), oDownloadTag, oFileName) : Exit Sub
         ' Downloaded entries are merged into the list only. They reach the saved file when OK is
-        ' clicked.
-        Call loadRegexes(oFileName)
-        Call File.Delete(oFileName)
-        butUpdate.Enabled = True
+        ' clicked. A download that is no list, or holds an entry without date, value or
+        ' description, is reported as a failed update.
+        Try
+            Call loadRegexes(oFileName)
+        Catch ex As Exception
+            Call cHDrDownloader_downloadError(oDownloadTag, ex)
+        Finally
+            Call File.Delete(oFileName)
+            butUpdate.Enabled = True
+        End Try
     End Sub
 
     Private Sub butUpdate_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles butUpdate.Click

@@ -163,8 +163,8 @@ Partial Public Class frmWizardPanelH
         ' has this already been set?
         If (properties.Contains(iKey)) Then
             properties.Remove(iKey)
-            properties.Add(iKey, iValue)
         End If
+        properties.Add(iKey, iValue)
 
     End Sub
 

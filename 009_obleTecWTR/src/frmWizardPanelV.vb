@@ -207,12 +207,12 @@ Public Class frmWizardPanelV
     End Function
 
     Sub replaceProperty(ByVal iKey As String, ByVal iValue As Object)
-        ' Only keys already present are replaced. An unknown key is silently ignored, not added. A
-        ' Nothing key makes Hashtable.Contains throw.
+        ' A key already present is replaced, an unknown key is added. A Nothing key makes
+        ' Hashtable.Contains throw.
         If properties.Contains(iKey) Then
             properties.Remove(iKey)
-            properties.Add(iKey, iValue)
         End If
+        properties.Add(iKey, iValue)
     End Sub
 
 #End Region ' FUNCTIONS

@@ -143,8 +143,8 @@ Module globals
                         Case 0
                             Return platformWindows.platformWindows95
                         Case 10
-                            ' Windows 98 and 98 SE both report minor version 10.
-                            If .Version.Revision.ToString = "2222A" Then
+                            ' Windows 98 and 98 SE both report minor version 10; the second edition's build is 2222.
+                            If .Version.Build = 2222 Then
                                 Return platformWindows.platformWindows98SE
                             Else
                                 Return platformWindows.platformWindows98

@@ -328,6 +328,15 @@ Public Class MirrorTests
             Assert.AreEqual(mBase & "/site/sub/a.htm", fix("href=a.htm>"))
             Assert.AreEqual(mBase & "/c/d.zip", fix("href = ""/c/d.zip?x=1&y=2"""))
             Assert.AreEqual("", fix("href=""http://[bad"""))
+            ' Secure and upper-case absolute addresses stay as they are.
+            Assert.AreEqual("https://127.0.0.1/e.zip", fix("href=""https://127.0.0.1/e.zip"""))
+            Assert.AreEqual("HTTP://127.0.0.1/f.zip", fix("href=""HTTP://127.0.0.1/f.zip"""))
+
+            ' The default expression finds addresses with quotes and without.
+            frmAnalyze.butDefault.PerformClick()
+            GetType(frmAnalyzeRoot).GetMethod("parseHTML", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(frmAnalyze, New Object() {"<a href=""b.htm"">b</a> <a href=files/c.htm>c</a> <a href=d.htm title=d>d</a>"})
+            CollectionAssert.AreEqual(New String() {mBase & "/site/sub/b.htm", mBase & "/site/sub/files/c.htm", mBase & "/site/sub/d.htm"},
+                                      CType(frmAnalyze.properties("availablecontent"), ArrayList))
         Finally
             stopProgram()
         End Try

@@ -139,6 +139,11 @@ Public Class WizardTests
         Assert.That(CType(panelAt(3), frmWizardPanelH).properties.Contains("availablecontent"), [Is].True)
         Assert.Throws(Of Exception)(Sub() objFinish.doGetProperty(1, "nosuchkey"))
         Assert.Throws(Of Exception)(Sub() objFinish.doGetProperty(42, "uri"))
+        ' A value put under a new key is kept, on either kind of panel.
+        CType(panelAt(3), frmWizardPanelH).replaceProperty("newkey", 3)
+        objFinish.replaceProperty("newkey", 8)
+        Assert.That(objFinish.doGetProperty(3, "newkey"), [Is].EqualTo(3))
+        Assert.That(objFinish.doGetProperty(8, "newkey"), [Is].EqualTo(8))
     End Sub
 
     <Test>
@@ -171,7 +176,7 @@ Public Class WizardTests
             Assert.That(File.Exists(Path.Combine(strProgramFolder, strScript.Substring(strScript.LastIndexOf("\"c) + 1))), [Is].True)
         End Using
         Using objKey As RegistryKey = Registry.ClassesRoot.OpenSubKey("webmirror\Shell\Open\Command")
-            Assert.That(objKey.GetValue(""), [Is].EqualTo(IOUtility.applicationPath() & "\webmirror.exe ""%1"""))
+            Assert.That(objKey.GetValue(""), [Is].EqualTo("""" & IOUtility.applicationPath() & "\webmirror.exe"" ""%1"""))
         End Using
         Assert.That(Path.GetFileName(GetType(IEIntegrate).Assembly.Location), [Is].EqualTo("webmirror.exe"))
         objSettings = New frmSettings()
@@ -260,6 +265,15 @@ Public Class WizardTests
         Assert.That(INIFile.getNameFromString("a b = c=d"), [Is].EqualTo("a b"))
         Assert.That(INIFile.getValueFromString("a b = c=d"), [Is].EqualTo("c=d"))
         Assert.That(gINIConfig.enumerateSections(), [Is].EqualTo({"advanced", "usersettings", "contentselectexpressions", "usagestatistics"}))
+
+        ' A file that the profile API writes anew is ANSI, and is listed as well.
+        Dim strANSI As String = Path.Combine(mDir, "ansi.ini")
+        File.WriteAllBytes(strANSI, New Byte() {})
+        Dim objANSI As INIFile = INIFile.fromFile(strANSI)
+        objANSI.WriteString("first", "a", "1")
+        objANSI.WriteString("second", "b", "2 ; two")
+        Assert.That(objANSI.enumerateSections(), [Is].EqualTo({"first", "second"}))
+        Assert.That(objANSI.enumerateValues("second"), [Is].EqualTo({"b=2"}))
     End Sub
 
     <Test>
@@ -274,7 +288,7 @@ Public Class WizardTests
                     Dim objStream As NetworkStream = objClient.GetStream()
                     strRequest = New StreamReader(objStream).ReadLine()
                     Dim strBody As String = "<regularexpressions>" &
-                        "<regularexpression><date>2005-01-01</date><value>src\s*=\s*(?:(?:\""(?&lt;url&gt;[^\""]*)\"")|(?&lt;url&gt;[^\s*] ))</value><description>Embedded content: the address of every src attribute.</description></regularexpression>" &
+                        "<regularexpression><date>2005-01-01</date><value>src\s*=\s*(?:(?:\""(?&lt;url&gt;[^\""]*)\"")|(?&lt;url&gt;[^\s&gt;\""']+))</value><description>Embedded content: the address of every src attribute.</description></regularexpression>" &
                         "<regularexpression><date>2026-01-01</date><value>new</value><description>from the update</description></regularexpression></regularexpressions>"
                     Dim bufResponse() As Byte = Text.Encoding.ASCII.GetBytes("HTTP/1.0 200 OK" & vbCrLf & "Content-Length: " & strBody.Length & vbCrLf & vbCrLf & strBody)
                     objStream.Write(bufResponse, 0, bufResponse.Length)
@@ -314,6 +328,53 @@ Public Class WizardTests
         objSelect = New frmRegexSelect(strFile)
         Assert.That(objSelect.lvwRegex.Items.Count, [Is].EqualTo(4))
         objSelect.Dispose()
+    End Sub
+
+    <Test>
+    Public Sub regexUpdateWithAnIncompleteEntryIsReportedAndItsFileDeleted()
+        ' The proxy answers the update address with an entry that has no date.
+        Dim objProxy As New TcpListener(IPAddress.Loopback, 0)
+        objProxy.Start()
+        Dim objThread As New Thread(
+            Sub()
+                Using objClient As TcpClient = objProxy.AcceptTcpClient()
+                    Dim objStream As NetworkStream = objClient.GetStream()
+                    Call New StreamReader(objStream).ReadLine()
+                    Dim strBody As String = "<regularexpressions><regularexpression><value>new</value><description>no date</description></regularexpression></regularexpressions>"
+                    Dim bufResponse() As Byte = Text.Encoding.ASCII.GetBytes("HTTP/1.0 200 OK" & vbCrLf & "Content-Length: " & strBody.Length & vbCrLf & vbCrLf & strBody)
+                    objStream.Write(bufResponse, 0, bufResponse.Length)
+                End Using
+            End Sub)
+        objThread.IsBackground = True
+        objThread.Start()
+        gINIConfig.WriteString("usersettings", "rootproxy", "True")
+        gINIConfig.WriteString("usersettings", "rootproxyenv", "False")
+        gINIConfig.WriteString("usersettings", "rootproxyadd", "http://127.0.0.1:" & CType(objProxy.LocalEndpoint, IPEndPoint).Port.ToString())
+
+        Dim objSelect As New frmRegexSelect(Path.Combine(mDir, "regexes.xml"))
+        objSelect.Show()
+        ' The failure's message box is answered as soon as it shows.
+        Dim strCaption As String = Nothing
+        Dim objAnswer As New System.Windows.Forms.Timer With {.Interval = 50}
+        AddHandler objAnswer.Tick,
+            Sub()
+                For Each objForm As Form In Application.OpenForms
+                    If objForm.Modal Then strCaption = objForm.Text : objForm.Close() : Exit For
+                Next
+            End Sub
+        objAnswer.Start()
+        objSelect.butUpdate.PerformClick()
+        Dim strTemporary As String = CType(GetType(frmRegexSelect).GetProperty("cHDrDownloader", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(objSelect), httpDownloader).fileName
+        Dim datEnd As DateTime = DateTime.Now.AddSeconds(20)
+        While Not objSelect.IsDisposed AndAlso DateTime.Now < datEnd
+            Application.DoEvents()
+            Thread.Sleep(20)
+        End While
+        objAnswer.Dispose()
+        objProxy.Stop()
+        Assert.That(strCaption, [Is].EqualTo("WebMirror - Regular expressions update"))
+        Assert.That(objSelect.IsDisposed, [Is].True)
+        Assert.That(File.Exists(strTemporary), [Is].False)
     End Sub
 
 End Class
