@@ -276,20 +276,18 @@ Public Class WizardTests
         Assert.That(objANSI.enumerateValues("second"), [Is].EqualTo({"b=2"}))
     End Sub
 
-    <Test>
-    Public Sub regexListIsShippedChosenAndUpdatedThroughTheProxySetting()
-        ' A proxy on 127.0.0.1 answers the update address with one known and one new expression.
+    ''' <summary>
+    ''' A proxy on 127.0.0.1 for one request, set as the root download's proxy: it hands the request
+    ''' line to onRequest and answers with strBody.
+    ''' </summary>
+    Private Function startUpdateProxy(ByVal strBody As String, ByVal onRequest As Action(Of String)) As TcpListener
         Dim objProxy As New TcpListener(IPAddress.Loopback, 0)
         objProxy.Start()
-        Dim strRequest As String = Nothing
         Dim objThread As New Thread(
             Sub()
                 Using objClient As TcpClient = objProxy.AcceptTcpClient()
                     Dim objStream As NetworkStream = objClient.GetStream()
-                    strRequest = New StreamReader(objStream).ReadLine()
-                    Dim strBody As String = "<regularexpressions>" &
-                        "<regularexpression><date>2005-01-01</date><value>src\s*=\s*(?:(?:\""(?&lt;url&gt;[^\""]*)\"")|(?&lt;url&gt;[^\s&gt;\""']+))</value><description>Embedded content: the address of every src attribute.</description></regularexpression>" &
-                        "<regularexpression><date>2026-01-01</date><value>new</value><description>from the update</description></regularexpression></regularexpressions>"
+                    onRequest(New StreamReader(objStream).ReadLine())
                     Dim bufResponse() As Byte = Text.Encoding.ASCII.GetBytes("HTTP/1.0 200 OK" & vbCrLf & "Content-Length: " & strBody.Length & vbCrLf & vbCrLf & strBody)
                     objStream.Write(bufResponse, 0, bufResponse.Length)
                 End Using
@@ -299,6 +297,17 @@ Public Class WizardTests
         gINIConfig.WriteString("usersettings", "rootproxy", "True")
         gINIConfig.WriteString("usersettings", "rootproxyenv", "False")
         gINIConfig.WriteString("usersettings", "rootproxyadd", "http://127.0.0.1:" & CType(objProxy.LocalEndpoint, IPEndPoint).Port.ToString())
+        Return objProxy
+    End Function
+
+    <Test>
+    Public Sub regexListIsShippedChosenAndUpdatedThroughTheProxySetting()
+        ' A proxy on 127.0.0.1 answers the update address with one known and one new expression.
+        Dim strRequest As String = Nothing
+        Dim objProxy As TcpListener = startUpdateProxy("<regularexpressions>" &
+            "<regularexpression><date>2005-01-01</date><value>src\s*=\s*(?:(?:\""(?&lt;url&gt;[^\""]*)\"")|(?&lt;url&gt;[^\s&gt;\""']+))</value><description>Embedded content: the address of every src attribute.</description></regularexpression>" &
+            "<regularexpression><date>2026-01-01</date><value>new</value><description>from the update</description></regularexpression></regularexpressions>",
+            Sub(strLine) strRequest = strLine)
 
         ' A missing list file is written from the shipped regexes.xml.
         Dim strFile As String = Path.Combine(mDir, "regexes.xml")
@@ -333,23 +342,9 @@ Public Class WizardTests
     <Test>
     Public Sub regexUpdateWithAnIncompleteEntryIsReportedAndItsFileDeleted()
         ' The proxy answers the update address with an entry that has no date.
-        Dim objProxy As New TcpListener(IPAddress.Loopback, 0)
-        objProxy.Start()
-        Dim objThread As New Thread(
-            Sub()
-                Using objClient As TcpClient = objProxy.AcceptTcpClient()
-                    Dim objStream As NetworkStream = objClient.GetStream()
-                    Call New StreamReader(objStream).ReadLine()
-                    Dim strBody As String = "<regularexpressions><regularexpression><value>new</value><description>no date</description></regularexpression></regularexpressions>"
-                    Dim bufResponse() As Byte = Text.Encoding.ASCII.GetBytes("HTTP/1.0 200 OK" & vbCrLf & "Content-Length: " & strBody.Length & vbCrLf & vbCrLf & strBody)
-                    objStream.Write(bufResponse, 0, bufResponse.Length)
-                End Using
+        Dim objProxy As TcpListener = startUpdateProxy("<regularexpressions><regularexpression><value>new</value><description>no date</description></regularexpression></regularexpressions>",
+            Sub(strLine)
             End Sub)
-        objThread.IsBackground = True
-        objThread.Start()
-        gINIConfig.WriteString("usersettings", "rootproxy", "True")
-        gINIConfig.WriteString("usersettings", "rootproxyenv", "False")
-        gINIConfig.WriteString("usersettings", "rootproxyadd", "http://127.0.0.1:" & CType(objProxy.LocalEndpoint, IPEndPoint).Port.ToString())
 
         Dim objSelect As New frmRegexSelect(Path.Combine(mDir, "regexes.xml"))
         objSelect.Show()
