@@ -13,6 +13,9 @@ dotnet build Suite.slnx -nologo -v q -clp:ErrorsOnly
 
 runner=$(ls "${NUGET_PACKAGES:-$HOME/.nuget/packages}"/nunit.consolerunner/3.16.3/tools/nunit3-console.exe)
 export MONO_IOMAP=all
+# Mono's dialogs keep their last folder in $HOME/.mono/mwf_config; a folder since removed makes the file dialog
+# stop on a message box that no test answers. The tests run with a home of their own.
+export HOME=$(mktemp -d /tmp/suite-test-home.XXXXXX)
 rm -rf .test-results; mkdir -p .test-results
 passed=0; failed=0; status=0
 for dll in tests/*/bin/Debug/net48/*.Tests.dll; do
