@@ -199,8 +199,8 @@ namespace AdapterInfo
                 //* Transfer the data
 				Marshal.PtrToStructure (pStructure, MyStructure);	
 
-                string eth0 = Marshal.PtrToStringAnsi(MyStructure.AdapterName);         //* assign the PTR address to a string
-				string MachineName = Marshal.PtrToStringAuto(MyStructure.FriendlyName);
+                string adapterName = Marshal.PtrToStringAnsi(MyStructure.AdapterName);         //* assign the PTR address to a string
+				string friendlyName = Marshal.PtrToStringAuto(MyStructure.FriendlyName);
 					
 
                 string PhysAddr = string.Empty;
@@ -220,7 +220,7 @@ namespace AdapterInfo
 					
 				// AdapterName is the subkey name under Interfaces. An adapter with no such subkey
 				// prints nothing at all.
-				RegistryKey AdaptersIP = InterfacesKey.OpenSubKey(eth0);
+				RegistryKey AdaptersIP = InterfacesKey.OpenSubKey(adapterName);
 					
 				if (AdaptersIP != null)
 				{
@@ -238,7 +238,7 @@ namespace AdapterInfo
 
 						// Text is appended and never cleared, so each click adds another copy of
 						// the list.
-						AdapterInfoTextBox.Text += "Network adapter: " + MachineName.ToString() + "\r\n";
+						AdapterInfoTextBox.Text += "Network adapter: " + friendlyName.ToString() + "\r\n";
 						AdapterInfoTextBox.Text += "IP Address: " + DHCPvalue + "\r\n";
 						AdapterInfoTextBox.Text += "MAC Address: " + PhysAddr + "\r\n\r\n";
 						bAnswer = true;
@@ -250,7 +250,7 @@ namespace AdapterInfo
 						//* (an empty one where the key holds no IPAddress either, e.g. a lease still pending)
 						string [] sArray = (string []) AdaptersIP.GetValue("IPAddress", new string [0]);
 
-						AdapterInfoTextBox.Text += "Network adapter: " + MachineName.ToString() + "\r\n";
+						AdapterInfoTextBox.Text += "Network adapter: " + friendlyName.ToString() + "\r\n";
 						for (int i = 0 ; i < sArray.Length; i++ )
 						{
 							AdapterInfoTextBox.Text += "IP Address: " + sArray[i] + "\r\n";
