@@ -154,7 +154,7 @@ namespace AdapterInfo
             nint bufPtr;
 
             bool bAnswer = false;
-			uint AdaptersStructureSize = (uint)100;
+			uint AdaptersStructureSize = 100;
 	
             //*
             //* GetAdapter information using the API call: GetAdaptersAddresses
