@@ -78,7 +78,7 @@ Public Class Main
 
                     ' Integer division turns bytes into whole megabytes; 500107862016 bytes gives
                     ' 476940 MB.
-                    Dsz = CLng(Dsz \ 1024 \ 1024)
+                    Dsz = Dsz \ 1024 \ 1024
 
                     LVItem.SubItems.Add(Dsz & " MB")   'Add the total size of the drives in Mega bytes 
                 Catch ex As Exception
@@ -119,7 +119,7 @@ Public Class Main
 
                     Dsz = DInfo.TotalSize
 
-                    Dsz = CLng(Dsz \ 1024 \ 1024)
+                    Dsz = Dsz \ 1024 \ 1024
 
                     LVItem.SubItems.Add(Dsz & " MB")   'Add the total size of the drives in Mega bytes 
                 Catch ex As Exception
@@ -151,7 +151,7 @@ Public Class Main
 
                     Dsz = DInfo.TotalSize
 
-                    Dsz = CLng(Dsz \ 1024 \ 1024)
+                    Dsz = Dsz \ 1024 \ 1024
 
                     LVItem.SubItems.Add(Dsz & " MB")   'Add the total size of the drives in Mega bytes 
                 Catch ex As Exception
