@@ -91,10 +91,9 @@ namespace SteganoList
                         if (attribute != null)
                         {
                             // The stored value keeps both quote characters. For name='ab',
-                            // partBeginPosition is 5 and i is 8, so s is 'ab' with its quotes, 4
+                            // partBeginPosition is 5 and i is 8, so the value is 'ab' with its quotes, 4
                             // characters.
-                            string s = text.Substring(partBeginPosition, i + 1 - partBeginPosition);
-                            attribute.Value = s;
+                            attribute.Value = text.Substring(partBeginPosition, i + 1 - partBeginPosition);
                             attribute = null;
                         }
                         stage = HtmlTag.PostionInTag.Space;
