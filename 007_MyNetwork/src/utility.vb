@@ -171,14 +171,14 @@ Module utility
     ''' summary message.
     ''' </summary>
     Public Function active_profile(ByVal strProfile As String) As Boolean
-        Dim strStatus As String = ""
-        Dim strIndex As String = ""
+        Dim strAdapterIndex As String = ""
+        Dim strAdapterName As String = ""
         Dim strIPAddr As String = ""
         Dim strGateway As String = ""
         Dim strSubnet As String = ""
         Dim strPriDns As String = ""
         Dim strAltDns As String = ""
-        Dim strSecWins As String = ""
+        Dim strPriWins As String = ""
         Dim strAltWins As String = ""
         Dim strFullstatus As String = ""
         Dim boIPStatic As Boolean
@@ -193,14 +193,14 @@ Module utility
             ' Rows are not unique by section name here; a later matching row overwrites the
             ' earlier values.
             If dsProfile.Tables("profile").Rows(inti).Item("p_profile") = strProfile Then
-                strIndex = dsProfile.Tables("profile").Rows(inti).Item("p_name")
+                strAdapterName = dsProfile.Tables("profile").Rows(inti).Item("p_name")
                 strIPAddr = dsProfile.Tables("profile").Rows(inti).Item("p_ip_addr")
                 strGateway = dsProfile.Tables("profile").Rows(inti).Item("p_gateway")
                 strSubnet = dsProfile.Tables("profile").Rows(inti).Item("p_subnet")
                 strSubnet = dsProfile.Tables("profile").Rows(inti).Item("p_subnet")
                 strPriDns = dsProfile.Tables("profile").Rows(inti).Item("p_dns_preferred")
                 strAltDns = dsProfile.Tables("profile").Rows(inti).Item("p_dns_alternate")
-                strSecWins = dsProfile.Tables("profile").Rows(inti).Item("p_wins_preferred")
+                strPriWins = dsProfile.Tables("profile").Rows(inti).Item("p_wins_preferred")
                 strAltWins = dsProfile.Tables("profile").Rows(inti).Item("p_wins_alternate")
 
                 ' Option Strict is off here, so the stored text is converted to a number for this
@@ -218,14 +218,14 @@ Module utility
         Try
             ' Backslash and quote are escaped so the adapter name stays inside the WQL string
             ' literal.
-            Dim query As New ManagementObjectSearcher("root\CIMV2", "SELECT * FROM Win32_NetworkAdapterConfiguration WHERE Caption like '%" + strIndex.Replace("\", "\\").Replace("'", "\'") + "%'")
+            Dim query As New ManagementObjectSearcher("root\CIMV2", "SELECT * FROM Win32_NetworkAdapterConfiguration WHERE Caption like '%" + strAdapterName.Replace("\", "\\").Replace("'", "\'") + "%'")
             Dim res As ManagementObject
 
 
             ' When several adapters match, the last Index wins. An empty name gives LIKE '%%',
             ' which matches every adapter.
             For Each res In query.Get
-                strStatus = res("Index")
+                strAdapterIndex = res("Index")
             Next
         Catch e As Management.ManagementException
             MessageBox.Show("An error occurred while querying for WMI data: " + e.Message)
@@ -233,10 +233,10 @@ Module utility
 
 
         Try
-            ' The adapter is bound by Index; an empty strStatus gives a path that names no
+            ' The adapter is bound by Index; an empty strAdapterIndex gives a path that names no
             ' instance.
             Dim mo As New ManagementObject("root\CIMV2", "Win32_NetworkAdapterConfiguration.Index='" + _
-            New String(strStatus.ToCharArray()) + "'", Nothing)
+            New String(strAdapterIndex.ToCharArray()) + "'", Nothing)
             Dim mboIP As ManagementBaseObject
             Dim retMBO As ManagementBaseObject
             Dim strArrIPAddr(), strArrSubnet(), strArrGateway() As String
@@ -309,7 +309,7 @@ Module utility
                 frmFlash.Close()
                 Try
                     ' Index is numeric, so it is used without quotes.
-                    Dim query As New ManagementObjectSearcher("root\CIMV2", "SELECT * FROM Win32_NetworkAdapterConfiguration where index=" & strStatus)
+                    Dim query As New ManagementObjectSearcher("root\CIMV2", "SELECT * FROM Win32_NetworkAdapterConfiguration where index=" & strAdapterIndex)
                     Dim res As ManagementObject
 
 
@@ -375,7 +375,7 @@ Module utility
             If boWinsEnable = True Then
                 mboIP = mo.GetMethodParameters("SetWINSServer")
 
-                mboIP("WINSPrimaryServer") = strSecWins
+                mboIP("WINSPrimaryServer") = strPriWins
                 mboIP("WINSSecondaryServer") = strAltWins
 
                 retMBO = mo.InvokeMethod("SetWINSServer", mboIP, Nothing)
