@@ -40,7 +40,6 @@ Public Interface IWizardPanel
         previous = back
         forward = [next]
         nextStep = [next]
-        options = [next]
     End Enum
 
     ''' <summary>

@@ -13,7 +13,7 @@ Public Class frmStart
     Private Sub frmStart_OnPanelSelected() Handles Me.OnPanelSelected
         raiseEvent_log(Me, New logMessage(logMessage.messageType.Notification, "frmStart_OnPanelSelected", 0))
         raiseEvent_disableButton(Me, IWizardPanel.stepButton.back)
-        raiseEvent_enableButton(Me, IWizardPanel.stepButton.options)
+        raiseEvent_enableButton(Me, IWizardPanel.stepButton.next)
     End Sub
 
 #End Region

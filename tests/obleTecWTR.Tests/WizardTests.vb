@@ -95,7 +95,7 @@ Public Class WizardTests
             Assert.That(panelAt(intStep), [Is].InstanceOf(arrTypes(intStep)), "step " & intStep)
         Next
 
-        ' The start panel disables Back and enables Next (its "options").
+        ' The start panel disables Back and enables Next.
         Assert.That(gFrmMain.butBack.Enabled, [Is].False)
         Assert.That(gFrmMain.butNext.Enabled, [Is].True)
         gFrmMain.butNext.PerformClick()
