@@ -389,14 +389,14 @@ Public Class xpBalloonTip
         Dim iLngOrigPointer As IntPtr
 
         Dim pTooltipInfo As System.IntPtr
-        Dim ILngMaxWith As System.IntPtr
+        Dim iLngParentHandle As System.IntPtr
 
         'Get the parent's handle
-        ILngMaxWith = cCtlParent.Handle
+        iLngParentHandle = cCtlParent.Handle
 
         'If the parent's handle is 0 
         'the tooltip won't be shown.
-        If ILngMaxWith.Equals(IntPtr.Zero) Then
+        If iLngParentHandle.Equals(IntPtr.Zero) Then
             Throw New Exception("The parent handle has not been set.")
         End If
 
