@@ -84,10 +84,10 @@ Public Class frmURISelect
 #End Region
 
     Private Sub txtURI_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtURI.TextChanged
-        Dim frmURI As System.Uri
+        Dim objURI As System.Uri
         Try
-            frmURI = New System.Uri(txtURI.Text)
-            replaceProperty("uri", frmURI)
+            objURI = New System.Uri(txtURI.Text)
+            replaceProperty("uri", objURI)
             eprError.SetError(txtURI, Nothing)
             raiseEvent_enableButton(Me, IWizardPanel.stepButton.next)
             raiseEvent_log(Me, New logMessage(logMessage.messageType.Notification, "A well formed URI has been entered.", 0))
