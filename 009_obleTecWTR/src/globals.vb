@@ -53,10 +53,10 @@ Module globals
 
     Public Sub clearstats()
         Dim intCounter As Integer
-        Dim objSections() As String = gINIConfig.enumerateValues("usagestatistics")
+        Dim objValues() As String = gINIConfig.enumerateValues("usagestatistics")
 
-        For intCounter = 0 To objSections.Length - 1
-            Dim strName As String = INIFile.getNameFromString(objSections(intCounter))
+        For intCounter = 0 To objValues.Length - 1
+            Dim strName As String = INIFile.getNameFromString(objValues(intCounter))
             ' Values are blanked but their names stay in the section.
             gINIConfig.WriteString("usagestatistics", strName, String.Empty)
         Next
