@@ -238,7 +238,7 @@ Public Class frmAnalyzeRoot
         gWPrPlayer.fromBuffer(getBufferFromResource("obleTec.WTR.Windows XP Menu Command.wav"))
 
         ' Set default regular expression.
-        txtRegEx.Text = "href\s*=\s*(?:(?:\""(?<url>[^\""]*)\"")|(?<url>[^\s>\""']+))".ToString
+        txtRegEx.Text = "href\s*=\s*(?:(?:\""(?<url>[^\""]*)\"")|(?<url>[^\s>\""']+))"
     End Sub
 
     Private Sub butAnalyze_Click(ByVal sender As System.Object, _

@@ -361,7 +361,7 @@ Public Class frmDestination
                                                     "(default)", _
                                                     properties("destfolder").ToString).ToString)
         gINIConfig.WriteString("usersettings", "uniquedir", cbxUniqueDir.Checked.ToString)
-        gINIConfig.WriteString("usersettings", "zippass", txtZIPPass.Text.ToString)
+        gINIConfig.WriteString("usersettings", "zippass", txtZIPPass.Text)
         gINIConfig.WriteString("usersettings", "deleteorig", cbxDeleteOrig.Checked.ToString)
         gINIConfig.WriteString("usersettings", "useorignames", properties("useorignames").ToString)
 
