@@ -81,7 +81,7 @@ Public Class frmContentDownload
         raiseEvent_enableButton(Me, IWizardPanel.stepButton.cancel)
         raiseEvent_disableButton(Me, IWizardPanel.stepButton.nextStep)
 
-        ' Mono mend: InvokeRequired stays False until the panel has a handle, so on the first visit
+        ' InvokeRequired stays False until the panel has a handle, so on the first visit
         ' the download's first events ran on its thread while Show built the controls.
         If Not IsHandleCreated Then CreateHandle()
         downloadNext()

@@ -38,7 +38,7 @@ Public Class frmRootDownload
         ' Update the progress information on screen.
         Call updateProgressInformation()
 
-        ' Mono mend: InvokeRequired stays False until the panel has a handle, so on the first visit
+        ' InvokeRequired stays False until the panel has a handle, so on the first visit
         ' the download's first events ran on its thread while Show built the controls.
         If Not IsHandleCreated Then CreateHandle()
 
