@@ -36,10 +36,6 @@ Public Interface IWizardPanel
         back = 1
         [next] = 2
         cancel = 4
-        ' Other names the panels use for the same buttons.
-        previous = back
-        forward = [next]
-        nextStep = [next]
     End Enum
 
     ''' <summary>

@@ -46,7 +46,7 @@ Public Class frmAnalyzeRoot
         ' Validates the restored expression so that Analyze is enabled only for a pattern that
         ' compiles.
         txtRegEx_TextChanged(Me, Nothing)
-        raiseEvent_enableButton(Me, IWizardPanel.stepButton.previous)
+        raiseEvent_enableButton(Me, IWizardPanel.stepButton.back)
         ' Next stays disabled until an analysis finds at least one item.
         raiseEvent_disableButton(Me, IWizardPanel.stepButton.next)
     End Sub

@@ -79,7 +79,7 @@ Public Class frmContentDownload
         cIntCurEllapsed = 0
         ' Next stays disabled until downloadNext finds the queue empty.
         raiseEvent_enableButton(Me, IWizardPanel.stepButton.cancel)
-        raiseEvent_disableButton(Me, IWizardPanel.stepButton.nextStep)
+        raiseEvent_disableButton(Me, IWizardPanel.stepButton.next)
 
         ' InvokeRequired stays False until the panel has a handle, so on the first visit
         ' the download's first events ran on its thread while Show built the controls.
@@ -105,7 +105,7 @@ Public Class frmContentDownload
             ' the queue runs dry.
             cIntCurEllapsed = cIntCurEllapsed + CType(lblCurETime.Text, Integer)
             lblTotalETime.Text = cIntCurEllapsed.ToString
-            raiseEvent_enableButton(Me, IWizardPanel.stepButton.nextStep)
+            raiseEvent_enableButton(Me, IWizardPanel.stepButton.next)
         Else
             cURICurURI = New Uri(cAltContentToDownload(0).ToString)
             cAltContentToDownload.RemoveAt(0)

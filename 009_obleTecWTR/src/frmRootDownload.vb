@@ -46,7 +46,7 @@ Public Class frmRootDownload
         Call setupHTTPDownloader(True)
 
         ' Can't move on from here yet.
-        raiseEvent_disableButton(Me, IWizardPanel.stepButton.forward)
+        raiseEvent_disableButton(Me, IWizardPanel.stepButton.next)
 
         ' Can cancel, though.
         raiseEvent_enableButton(Me, IWizardPanel.stepButton.cancel)
@@ -212,7 +212,7 @@ Public Class frmRootDownload
         Call replaceStatIfHigher("longestroottime", CInt(lblETime.Text))
         Call replaceStatIfHigher("largestrootfilesize", CInt(New FileInfo(oFileName).Length))
 
-        raiseEvent_enableButton(Me, IWizardPanel.stepButton.forward)
+        raiseEvent_enableButton(Me, IWizardPanel.stepButton.next)
 
     End Sub
 
