@@ -45,9 +45,9 @@ Partial Public Class fMain
             If t = True Then
                 Dim DirFold As New FolderBrowserDialog
                 If DirFold.ShowDialog = Windows.Forms.DialogResult.OK Then
-                    str = Nothing
-                    str = DirFold.SelectedPath
-                    PathTex.Text = str
+                    CurrentPath = Nothing
+                    CurrentPath = DirFold.SelectedPath
+                    PathTex.Text = CurrentPath
                 Else
                     ' On cancel the list stays cleared with only the headers, and ProBar stays at
                     ' 0. The wait cursor has not been set yet at this point, so resetting it only
@@ -57,11 +57,11 @@ Partial Public Class fMain
                 End If
 
             Else
-                str = Nothing
-                str = s
+                CurrentPath = Nothing
+                CurrentPath = s
             End If
 
-            Dim dirInfo As New System.IO.DirectoryInfo(str)
+            Dim dirInfo As New System.IO.DirectoryInfo(CurrentPath)
             Me.Cursor = Cursors.WaitCursor
             ' Fifteen is the exact number of ProBar.Value += 1 steps below: 7 for the folder, 4
             ' for the parent and 4 for the root. A new counted row needs a higher Maximum, or
@@ -161,7 +161,7 @@ Partial Public Class fMain
         ButLoad.Left = ProBar.Width + FindDes.Width + PathTex.Width + 12
         BBut.Left = ProBar.Width + FindDes.Width + PathTex.Width + ButLoad.Width + 16
 
-        ' In file mode the menu offers "Open" and the attribute settings of the file in str.
+        ' In file mode the menu offers "Open" and the attribute settings of the file in CurrentPath.
         FFB2.Visible = True
         FFB1.Text = "Open"
 
@@ -176,17 +176,17 @@ Partial Public Class fMain
             Dim FileOp As New OpenFileDialog
             FileOp.Filter = "All Files (*.*)|*.*"
             If FileOp.ShowDialog = Windows.Forms.DialogResult.OK Then
-                str = FileOp.FileName
-                PathTex.Text = str
+                CurrentPath = FileOp.FileName
+                PathTex.Text = CurrentPath
             Else
                 Me.Cursor = Cursors.Default
                 Exit Sub
             End If
         Else
-            str = s
+            CurrentPath = s
         End If
 
-        Dim F As New System.IO.FileInfo(str)
+        Dim F As New System.IO.FileInfo(CurrentPath)
         Me.Cursor = Cursors.WaitCursor
         ProBar.Maximum = 11
 
@@ -242,10 +242,10 @@ Partial Public Class fMain
     End Sub
 
     ''' <summary>
-    ''' Checks the attribute menu items that the file in str carries, and clears the others.
+    ''' Checks the attribute menu items that the file in CurrentPath carries, and clears the others.
     ''' </summary>
     Private Sub CheckAttribute()
-        Dim A As FileAttributes = System.IO.File.GetAttributes(str)
+        Dim A As FileAttributes = System.IO.File.GetAttributes(CurrentPath)
         Nor.Checked = (A And FileAttributes.Normal) <> 0
         ReOn.Checked = (A And FileAttributes.ReadOnly) <> 0
         Hidd.Checked = (A And FileAttributes.Hidden) <> 0

@@ -148,9 +148,9 @@ L0:
     ''' </summary>
     Private Sub Nor_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Nor.Click
         On Error GoTo L0
-        ' str holds the path of the selected file. An empty or invalid path throws here and leads
+        ' CurrentPath holds the path of the selected file. An empty or invalid path throws here and leads
         ' to the error box.
-        Dim MysysFileInfo As New System.IO.FileInfo(str)
+        Dim MysysFileInfo As New System.IO.FileInfo(CurrentPath)
         MysysFileInfo.Attributes = FileAttributes.Normal
         ' This runs only after a successful set, so the attribute menu shows the file's new state.
         ' After a failure the menu is left as it was.
@@ -164,7 +164,7 @@ L0:
 
     Private Sub ReOn_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ReOn.Click
         On Error GoTo L0
-        Dim MysysFileInfo As New System.IO.FileInfo(str)
+        Dim MysysFileInfo As New System.IO.FileInfo(CurrentPath)
         MysysFileInfo.Attributes = FileAttributes.ReadOnly
         CheckAttribute()
         Exit Sub
@@ -176,7 +176,7 @@ L0:
 
     Private Sub Hidd_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Hidd.Click
         On Error GoTo L0
-        Dim MysysFileInfo As New System.IO.FileInfo(str)
+        Dim MysysFileInfo As New System.IO.FileInfo(CurrentPath)
         MysysFileInfo.Attributes = FileAttributes.Hidden
         CheckAttribute()
         Exit Sub
@@ -188,7 +188,7 @@ L0:
 
     Private Sub Sys_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Sys.Click
         On Error GoTo L0
-        Dim MysysFileInfo As New System.IO.FileInfo(str)
+        Dim MysysFileInfo As New System.IO.FileInfo(CurrentPath)
         MysysFileInfo.Attributes = FileAttributes.System
         CheckAttribute()
         Exit Sub
@@ -200,7 +200,7 @@ L0:
 
     Private Sub Offl_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Offl.Click
         On Error GoTo L0
-        Dim MysysFileInfo As New System.IO.FileInfo(str)
+        Dim MysysFileInfo As New System.IO.FileInfo(CurrentPath)
         MysysFileInfo.Attributes = FileAttributes.Offline
         CheckAttribute()
         Exit Sub
@@ -212,7 +212,7 @@ L0:
 
     Private Sub Temff_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Temff.Click
         On Error GoTo L0
-        Dim MysysFileInfo As New System.IO.FileInfo(str)
+        Dim MysysFileInfo As New System.IO.FileInfo(CurrentPath)
         MysysFileInfo.Attributes = FileAttributes.Temporary
         CheckAttribute()
         Exit Sub
@@ -224,7 +224,7 @@ L0:
 
     Private Sub Dev_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Dev.Click
         On Error GoTo L0
-        Dim MysysFileInfo As New System.IO.FileInfo(str)
+        Dim MysysFileInfo As New System.IO.FileInfo(CurrentPath)
         MysysFileInfo.Attributes = FileAttributes.Device
         CheckAttribute()
         Exit Sub
@@ -243,7 +243,7 @@ L0:
     Private Sub Comp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Comp.Click
         On Error GoTo L0
         ' FSCTL_SET_COMPRESSION (&H9C040) with COMPRESSION_FORMAT_DEFAULT (1).
-        Dim MysysFile As New FileStream(str, FileMode.Open, FileAccess.ReadWrite)
+        Dim MysysFile As New FileStream(CurrentPath, FileMode.Open, FileAccess.ReadWrite)
         Dim Done As Boolean = DeviceIoControl(MysysFile.SafeFileHandle, &H9C040, 1, 2, IntPtr.Zero, 0, 0, IntPtr.Zero)
         MysysFile.Close()
         If Not Done Then GoTo L0
@@ -257,7 +257,7 @@ L0:
 
     Private Sub Enc_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Enc.Click
         On Error GoTo L0
-        Dim MysysFileInfo As New System.IO.FileInfo(str)
+        Dim MysysFileInfo As New System.IO.FileInfo(CurrentPath)
         MysysFileInfo.Encrypt()
         CheckAttribute()
         Exit Sub

@@ -27,7 +27,7 @@ Partial Public Class fMain
     Private OSPlatform As String
     Private WListSTR As String
     Private LWL As ListViewItem
-    Private str As String
+    Private CurrentPath As String
 
     Friend WithEvents ListW As System.Windows.Forms.ListView
     Friend WithEvents PathTex As System.Windows.Forms.TextBox
@@ -304,8 +304,8 @@ Partial Public Class fMain
     End Sub
 
     Private Sub BBut_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BBut.Click
-        ' str is cleared before each action so a value from an earlier run is not reused.
-        str = Nothing
+        ' CurrentPath is cleared before each action so a value from an earlier run is not reused.
+        CurrentPath = Nothing
         Select Case WListSTR
             Case "FileInfo"
                 ' Browse passes True with an empty path. Load below passes False with the typed
@@ -320,7 +320,7 @@ Partial Public Class fMain
 
     Private Sub ButLoad_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButLoad.Click
 
-        str = Nothing
+        CurrentPath = Nothing
 
         Dim fl As System.IO.FileInfo
         Dim dr As System.IO.DirectoryInfo
