@@ -612,15 +612,15 @@ Partial Public Class fMain
 #Region "Services"
 
     Private Sub Startservice()
-        Dim CurProcess As ServiceProcess.ServiceController
+        Dim CurService As ServiceProcess.ServiceController
 
         Try
             Cursor = Cursors.WaitCursor
-            CurProcess = CType(Colection.Item(ListW.SelectedItems(0).SubItems(4).Text), ServiceProcess.ServiceController)
+            CurService = CType(Colection.Item(ListW.SelectedItems(0).SubItems(4).Text), ServiceProcess.ServiceController)
 
             ' ServiceController.Start returns without waiting for the new status, so the reloaded
             ' list can still show a pending state.
-            CurProcess.Start()
+            CurService.Start()
 
             LoadServices()
 
@@ -636,15 +636,15 @@ Partial Public Class fMain
     End Sub
 
     Private Sub StopService()
-        Dim CurProcess As ServiceProcess.ServiceController
+        Dim CurService As ServiceProcess.ServiceController
 
         Try
             Cursor = Cursors.WaitCursor
 
             ' Subitem 4 holds the 1-based key written by the loader. Stop, Pause and Continue
             ' throw when the service cannot accept them, and the catch shows the message.
-            CurProcess = CType(Colection.Item(ListW.SelectedItems(0).SubItems(4).Text), ServiceProcess.ServiceController)
-            CurProcess.Stop()
+            CurService = CType(Colection.Item(ListW.SelectedItems(0).SubItems(4).Text), ServiceProcess.ServiceController)
+            CurService.Stop()
 
             LoadServices()
 
@@ -660,13 +660,13 @@ Partial Public Class fMain
     End Sub
 
     Private Sub PauseService()
-        Dim CurProcess As ServiceProcess.ServiceController
+        Dim CurService As ServiceProcess.ServiceController
 
         Try
             Cursor = Cursors.WaitCursor
 
-            CurProcess = CType(Colection.Item(ListW.SelectedItems(0).SubItems(4).Text), ServiceProcess.ServiceController)
-            CurProcess.Pause()
+            CurService = CType(Colection.Item(ListW.SelectedItems(0).SubItems(4).Text), ServiceProcess.ServiceController)
+            CurService.Pause()
 
             LoadServices()
 
@@ -682,13 +682,13 @@ Partial Public Class fMain
     End Sub
 
     Private Sub ContinueServices()
-        Dim CurProcess As ServiceProcess.ServiceController
+        Dim CurService As ServiceProcess.ServiceController
 
         Try
             Cursor = Cursors.WaitCursor
 
-            CurProcess = CType(Colection.Item(ListW.SelectedItems(0).SubItems(4).Text), ServiceProcess.ServiceController)
-            CurProcess.Continue()
+            CurService = CType(Colection.Item(ListW.SelectedItems(0).SubItems(4).Text), ServiceProcess.ServiceController)
+            CurService.Continue()
 
             LoadServices()
 
@@ -707,11 +707,11 @@ Partial Public Class fMain
         Cursor = Cursors.WaitCursor
         Dim J As Integer = 1
 
-        Dim CurProcess As ServiceProcess.ServiceController
-        Dim AllProcess() As ServiceProcess.ServiceController
+        Dim CurService As ServiceProcess.ServiceController
+        Dim AllServices() As ServiceProcess.ServiceController
         ' The service list and Colection are rebuilt together, so row keys always match the
         ' current snapshot.
-        AllProcess = ServiceProcess.ServiceController.GetServices()
+        AllServices = ServiceProcess.ServiceController.GetServices()
 
         ListW.Visible = True
         Colection = New Collection
@@ -723,18 +723,18 @@ Partial Public Class fMain
         ListW.Columns.Add("Name", 175, HorizontalAlignment.Left)
         ListW.Columns.Add("Status", 100, HorizontalAlignment.Left)
         ListW.Columns.Add("Service Type", 250, HorizontalAlignment.Left)
-        ProBar.Maximum = AllProcess.Length
+        ProBar.Maximum = AllServices.Length
         J = 0
-        For J = 0 To AllProcess.Length - 1
+        For J = 0 To AllServices.Length - 1
             ProBar.Value += 1
-            CurProcess = AllProcess(J)
+            CurService = AllServices(J)
             ' Keys are the 1-based position of the service in this snapshot, for example "1" for
-            ' AllProcess(0). They are not tied to the service name.
-            Colection.Add(CurProcess, CStr(J + 1), Nothing, Nothing)
-            LWL = ListW.Items.Add(CStr(CurProcess.DisplayName), 83)
-            LWL.SubItems.Add(CStr(CurProcess.ServiceName))
-            LWL.SubItems.Add(CStr(CurProcess.Status.ToString))
-            LWL.SubItems.Add(CStr(CurProcess.ServiceType.ToString))
+            ' AllServices(0). They are not tied to the service name.
+            Colection.Add(CurService, CStr(J + 1), Nothing, Nothing)
+            LWL = ListW.Items.Add(CStr(CurService.DisplayName), 83)
+            LWL.SubItems.Add(CStr(CurService.ServiceName))
+            LWL.SubItems.Add(CStr(CurService.Status.ToString))
+            LWL.SubItems.Add(CStr(CurService.ServiceType.ToString))
             ' This fifth subitem has no column header. It carries the Colection key that the
             ' service and driver actions read back.
             LWL.SubItems.Add(CStr(J + 1))
@@ -783,15 +783,15 @@ Partial Public Class fMain
 #Region "Drivers"
 
     Private Sub StartDriver()
-        Dim CurProcess As ServiceProcess.ServiceController
+        Dim CurDriver As ServiceProcess.ServiceController
 
         Try
             Cursor = Cursors.WaitCursor
             ' This uses the same subitem-4 lookup as the service actions, so the driver list must
             ' store its Colection key in that same position.
-            CurProcess = CType(Colection.Item(ListW.SelectedItems(0).SubItems(4).Text), ServiceProcess.ServiceController)
+            CurDriver = CType(Colection.Item(ListW.SelectedItems(0).SubItems(4).Text), ServiceProcess.ServiceController)
 
-            CurProcess.Start()
+            CurDriver.Start()
 
             LoadDrivers()
 
@@ -807,13 +807,13 @@ Partial Public Class fMain
     End Sub
 
     Private Sub StopDriver()
-        Dim CurProcess As ServiceProcess.ServiceController
+        Dim CurDriver As ServiceProcess.ServiceController
 
         Try
             Cursor = Cursors.WaitCursor
 
-            CurProcess = CType(Colection.Item(ListW.SelectedItems(0).SubItems(4).Text), ServiceProcess.ServiceController)
-            CurProcess.Stop()
+            CurDriver = CType(Colection.Item(ListW.SelectedItems(0).SubItems(4).Text), ServiceProcess.ServiceController)
+            CurDriver.Stop()
 
             LoadDrivers()
 
@@ -830,13 +830,13 @@ Partial Public Class fMain
     End Sub
 
     Private Sub PauseDriver()
-        Dim CurProcess As ServiceProcess.ServiceController
+        Dim CurDriver As ServiceProcess.ServiceController
 
         Try
             Cursor = Cursors.WaitCursor
 
-            CurProcess = CType(Colection.Item(ListW.SelectedItems(0).SubItems(4).Text), ServiceProcess.ServiceController)
-            CurProcess.Pause()
+            CurDriver = CType(Colection.Item(ListW.SelectedItems(0).SubItems(4).Text), ServiceProcess.ServiceController)
+            CurDriver.Pause()
 
             LoadDrivers()
 
@@ -852,13 +852,13 @@ Partial Public Class fMain
     End Sub
 
     Private Sub ContinueDriver()
-        Dim CurProcess As ServiceProcess.ServiceController
+        Dim CurDriver As ServiceProcess.ServiceController
 
         Try
             Cursor = Cursors.WaitCursor
 
-            CurProcess = CType(Colection.Item(ListW.SelectedItems(0).SubItems(4).Text), ServiceProcess.ServiceController)
-            CurProcess.Continue() ' daca e pauza da restart
+            CurDriver = CType(Colection.Item(ListW.SelectedItems(0).SubItems(4).Text), ServiceProcess.ServiceController)
+            CurDriver.Continue() ' daca e pauza da restart
 
             LoadDrivers()
 
@@ -878,9 +878,9 @@ Partial Public Class fMain
         Cursor = Cursors.WaitCursor
         Dim J As Integer
 
-        Dim CurProcess As ServiceProcess.ServiceController
-        Dim AllProcess() As ServiceProcess.ServiceController
-        AllProcess = ServiceProcess.ServiceController.GetDevices()
+        Dim CurDriver As ServiceProcess.ServiceController
+        Dim AllDrivers() As ServiceProcess.ServiceController
+        AllDrivers = ServiceProcess.ServiceController.GetDevices()
 
         ListW.Visible = True
         Colection = New Collection
@@ -891,17 +891,17 @@ Partial Public Class fMain
         ListW.Columns.Add("Name", 175, HorizontalAlignment.Left)
         ListW.Columns.Add("Status", 100, HorizontalAlignment.Left)
         ListW.Columns.Add("Driver Type", 250, HorizontalAlignment.Left)
-        ProBar.Maximum = AllProcess.Length
-        For J = 0 To AllProcess.Length - 1
+        ProBar.Maximum = AllDrivers.Length
+        For J = 0 To AllDrivers.Length - 1
             ProBar.Value += 1
-            CurProcess = AllProcess(J)
+            CurDriver = AllDrivers(J)
             ' As in LoadServices: the 1-based position is the Colection key, kept in subitem 4,
             ' which the driver actions and MoreDriver read back.
-            Colection.Add(CurProcess, CStr(J + 1), Nothing, Nothing)
-            LWL = ListW.Items.Add(CStr(CurProcess.DisplayName), 26)
-            LWL.SubItems.Add(CStr(CurProcess.ServiceName))
-            LWL.SubItems.Add(CStr(CurProcess.Status.ToString))
-            LWL.SubItems.Add(CStr(CurProcess.ServiceType.ToString))
+            Colection.Add(CurDriver, CStr(J + 1), Nothing, Nothing)
+            LWL = ListW.Items.Add(CStr(CurDriver.DisplayName), 26)
+            LWL.SubItems.Add(CStr(CurDriver.ServiceName))
+            LWL.SubItems.Add(CStr(CurDriver.Status.ToString))
+            LWL.SubItems.Add(CStr(CurDriver.ServiceType.ToString))
             LWL.SubItems.Add(CStr(J + 1))
         Next
 
