@@ -262,13 +262,13 @@ Partial Public Class fMain
         ' without a second column, nothing is opened; a value that is no folder is reported.
         If ListW.SelectedItems.Count = 0 OrElse ListW.SelectedItems.Item(0).SubItems.Count < 2 Then Exit Sub
         Me.Cursor = Cursors.WaitCursor
-        Dim gut As String = ListW.SelectedItems.Item(0).SubItems.Item(1).Text
-        If Not Directory.Exists(gut) Then
+        Dim FolderPath As String = ListW.SelectedItems.Item(0).SubItems.Item(1).Text
+        If Not Directory.Exists(FolderPath) Then
             Me.Cursor = Cursors.Default
             MsgBox("Could not find folder path!", MsgBoxStyle.Critical, "Critical error!")
             Exit Sub
         End If
-        Dim f As Process = Process.Start(gut)
+        Dim f As Process = Process.Start(FolderPath)
         ' This only marks the action as done. Maximum is left as the current view set it.
         ProBar.Value = ProBar.Maximum
         Me.Cursor = Cursors.Default
@@ -307,44 +307,44 @@ Partial Public Class fMain
                     ' The second argument of Items.Add is an image index into the ListView's image
                     ' list.
                     LWL = ListW.Items.Add("Favorites", 7)
-                    Dim Cagura As String = MainDisk & "Documents and Settings\All Users\Favorites"
-                    LWL.SubItems.Add(Cagura)
+                    Dim FolderPath As String = MainDisk & "Documents and Settings\All Users\Favorites"
+                    LWL.SubItems.Add(FolderPath)
 
                     LWL = ListW.Items.Add("Start Menu", 45)
-                    Cagura = MainDisk & "Documents and Settings\All Users\Start Menu"
-                    LWL.SubItems.Add(Cagura)
+                    FolderPath = MainDisk & "Documents and Settings\All Users\Start Menu"
+                    LWL.SubItems.Add(FolderPath)
 
                     LWL = ListW.Items.Add("Programs", 7)
-                    Cagura = MainDisk & "Documents and Settings\All Users\Start Menu\Programs"
-                    LWL.SubItems.Add(Cagura)
+                    FolderPath = MainDisk & "Documents and Settings\All Users\Start Menu\Programs"
+                    LWL.SubItems.Add(FolderPath)
 
                     LWL = ListW.Items.Add("Accessories", 7)
-                    Cagura = MainDisk & "Documents and Settings\All Users\Start Menu\Programs\Accessories"
-                    LWL.SubItems.Add(Cagura)
+                    FolderPath = MainDisk & "Documents and Settings\All Users\Start Menu\Programs\Accessories"
+                    LWL.SubItems.Add(FolderPath)
 
                     LWL = ListW.Items.Add("Templates", 7)
-                    Cagura = MainDisk & "Documents and Settings\All Users\Templates"
-                    LWL.SubItems.Add(Cagura)
+                    FolderPath = MainDisk & "Documents and Settings\All Users\Templates"
+                    LWL.SubItems.Add(FolderPath)
 
                     LWL = ListW.Items.Add("Aplication Data", 7)
-                    Cagura = MainDisk & "Documents and Settings\All Users\Application Data"
-                    LWL.SubItems.Add(Cagura)
+                    FolderPath = MainDisk & "Documents and Settings\All Users\Application Data"
+                    LWL.SubItems.Add(FolderPath)
 
                     LWL = ListW.Items.Add("Startup", 7)
-                    Cagura = MainDisk & "Documents and Settings\All Users\Start Menu\Programs\Startup"
-                    LWL.SubItems.Add(Cagura)
+                    FolderPath = MainDisk & "Documents and Settings\All Users\Start Menu\Programs\Startup"
+                    LWL.SubItems.Add(FolderPath)
 
                     LWL = ListW.Items.Add("Desktop", 27)
-                    Cagura = MainDisk & "Documents and Settings\All Users\Desktop"
-                    LWL.SubItems.Add(Cagura)
+                    FolderPath = MainDisk & "Documents and Settings\All Users\Desktop"
+                    LWL.SubItems.Add(FolderPath)
 
                     LWL = ListW.Items.Add("Network Service", 7)
-                    Cagura = MainDisk & "Documents and Settings\NetworkService"
-                    LWL.SubItems.Add(Cagura)
+                    FolderPath = MainDisk & "Documents and Settings\NetworkService"
+                    LWL.SubItems.Add(FolderPath)
 
                     LWL = ListW.Items.Add("Local Service", 7)
-                    Cagura = MainDisk & "Documents and Settings\LocalService"
-                    LWL.SubItems.Add(Cagura)
+                    FolderPath = MainDisk & "Documents and Settings\LocalService"
+                    LWL.SubItems.Add(FolderPath)
 
                 Case "User"
                     dirInfo = New System.IO.DirectoryInfo(MainDisk & "Documents and Settings\")
@@ -365,60 +365,60 @@ Partial Public Class fMain
                 Case "Other"
 
                     LWL = ListW.Items.Add("WINDOWS", 14)
-                    Dim Cagura As String = MainDisk & "WINDOWS"
-                    LWL.SubItems.Add(Cagura)
+                    Dim FolderPath As String = MainDisk & "WINDOWS"
+                    LWL.SubItems.Add(FolderPath)
 
                     LWL = ListW.Items.Add("System32", 14)
-                    Cagura = MainDisk & "WINDOWS\system32"
-                    LWL.SubItems.Add(Cagura)
+                    FolderPath = MainDisk & "WINDOWS\system32"
+                    LWL.SubItems.Add(FolderPath)
 
                     LWL = ListW.Items.Add("System", 14)
-                    Cagura = MainDisk & "WINDOWS\system"
-                    LWL.SubItems.Add(Cagura)
+                    FolderPath = MainDisk & "WINDOWS\system"
+                    LWL.SubItems.Add(FolderPath)
 
                     LWL = ListW.Items.Add("Program Files", 14)
-                    Cagura = MainDisk & "Program Files"
-                    LWL.SubItems.Add(Cagura)
+                    FolderPath = MainDisk & "Program Files"
+                    LWL.SubItems.Add(FolderPath)
 
                     LWL = ListW.Items.Add("Common Files", 14)
-                    Cagura = MainDisk & "Program Files\Common Files"
-                    LWL.SubItems.Add(Cagura)
+                    FolderPath = MainDisk & "Program Files\Common Files"
+                    LWL.SubItems.Add(FolderPath)
 
                     LWL = ListW.Items.Add("Device", 14)
-                    Cagura = MainDisk & "WINDOWS\inf"
-                    LWL.SubItems.Add(Cagura)
+                    FolderPath = MainDisk & "WINDOWS\inf"
+                    LWL.SubItems.Add(FolderPath)
 
                     LWL = ListW.Items.Add("Fonts", 14)
-                    Cagura = MainDisk & "WINDOWS\Fonts"
-                    LWL.SubItems.Add(Cagura)
+                    FolderPath = MainDisk & "WINDOWS\Fonts"
+                    LWL.SubItems.Add(FolderPath)
 
                     LWL = ListW.Items.Add("Wallpaper", 14)
-                    Cagura = MainDisk & "WINDOWS\Web\Wallpaper"
-                    LWL.SubItems.Add(Cagura)
+                    FolderPath = MainDisk & "WINDOWS\Web\Wallpaper"
+                    LWL.SubItems.Add(FolderPath)
 
                     LWL = ListW.Items.Add("Help", 14)
-                    Cagura = MainDisk & "WINDOWS\Help"
-                    LWL.SubItems.Add(Cagura)
+                    FolderPath = MainDisk & "WINDOWS\Help"
+                    LWL.SubItems.Add(FolderPath)
 
                     LWL = ListW.Items.Add("Media", 14)
-                    Cagura = MainDisk & "WINDOWS\Media"
-                    LWL.SubItems.Add(Cagura)
+                    FolderPath = MainDisk & "WINDOWS\Media"
+                    LWL.SubItems.Add(FolderPath)
 
                     LWL = ListW.Items.Add("Security", 14)
-                    Cagura = MainDisk & "WINDOWS\security"
-                    LWL.SubItems.Add(Cagura)
+                    FolderPath = MainDisk & "WINDOWS\security"
+                    LWL.SubItems.Add(FolderPath)
 
                     LWL = ListW.Items.Add("Tasks", 14)
-                    Cagura = MainDisk & "WINDOWS\Tasks"
-                    LWL.SubItems.Add(Cagura)
+                    FolderPath = MainDisk & "WINDOWS\Tasks"
+                    LWL.SubItems.Add(FolderPath)
 
                     LWL = ListW.Items.Add("Web", 14)
-                    Cagura = MainDisk & "WINDOWS\Web"
-                    LWL.SubItems.Add(Cagura)
+                    FolderPath = MainDisk & "WINDOWS\Web"
+                    LWL.SubItems.Add(FolderPath)
 
                     LWL = ListW.Items.Add("Windows Themes", 14)
-                    Cagura = MainDisk & "WINDOWS\Resources\Themes"
-                    LWL.SubItems.Add(Cagura)
+                    FolderPath = MainDisk & "WINDOWS\Resources\Themes"
+                    LWL.SubItems.Add(FolderPath)
 
             End Select
 
@@ -434,118 +434,118 @@ Partial Public Class fMain
     Private Sub SysFolUser(ByVal user As String)
         Dim uf As String = "*User folder: " & user & "*"
         LWL = ListW.Items.Add(uf, 68)
-        Dim THE As String = MainDisk & "Documents and Settings\" & user
-        LWL.SubItems.Add(THE)
+        Dim FolderPath As String = MainDisk & "Documents and Settings\" & user
+        LWL.SubItems.Add(FolderPath)
 
         uf = MainDisk & "Documents and Settings\" & user & "\"
 
         LWL = ListW.Items.Add("Application Data", 8)
-        THE = uf & "Application Data"
-        LWL.SubItems.Add(THE)
+        FolderPath = uf & "Application Data"
+        LWL.SubItems.Add(FolderPath)
 
         LWL = ListW.Items.Add("Cookies", 8)
-        THE = uf & "Cookies"
-        LWL.SubItems.Add(THE)
+        FolderPath = uf & "Cookies"
+        LWL.SubItems.Add(FolderPath)
 
         LWL = ListW.Items.Add("Desktop", 27)
-        THE = uf & "Desktop"
-        LWL.SubItems.Add(THE)
+        FolderPath = uf & "Desktop"
+        LWL.SubItems.Add(FolderPath)
 
         LWL = ListW.Items.Add("Favorites", 8)
-        THE = uf & "Favorites"
-        LWL.SubItems.Add(THE)
+        FolderPath = uf & "Favorites"
+        LWL.SubItems.Add(FolderPath)
 
         LWL = ListW.Items.Add("Local Settings", 8)
-        THE = uf & "Local Settings"
-        LWL.SubItems.Add(THE)
+        FolderPath = uf & "Local Settings"
+        LWL.SubItems.Add(FolderPath)
 
         LWL = ListW.Items.Add("LS Application Data", 8)
-        THE = uf & "Local Settings\Application Data"
-        LWL.SubItems.Add(THE)
+        FolderPath = uf & "Local Settings\Application Data"
+        LWL.SubItems.Add(FolderPath)
 
         LWL = ListW.Items.Add("My Documents", 8)
-        THE = uf & "My Documents"
-        LWL.SubItems.Add(THE)
+        FolderPath = uf & "My Documents"
+        LWL.SubItems.Add(FolderPath)
 
         LWL = ListW.Items.Add("My Music", 34)
-        THE = uf & "My Documents\My Music"
-        LWL.SubItems.Add(THE)
+        FolderPath = uf & "My Documents\My Music"
+        LWL.SubItems.Add(FolderPath)
 
         LWL = ListW.Items.Add("My Pictures", 29)
-        THE = uf & "My Documents\My Pictures"
-        LWL.SubItems.Add(THE)
+        FolderPath = uf & "My Documents\My Pictures"
+        LWL.SubItems.Add(FolderPath)
 
         LWL = ListW.Items.Add("NetHood", 8)
-        THE = uf & "NetHood"
-        LWL.SubItems.Add(THE)
+        FolderPath = uf & "NetHood"
+        LWL.SubItems.Add(FolderPath)
 
         LWL = ListW.Items.Add("PrintHood", 8)
-        THE = uf & "PrintHood"
-        LWL.SubItems.Add(THE)
+        FolderPath = uf & "PrintHood"
+        LWL.SubItems.Add(FolderPath)
 
         LWL = ListW.Items.Add("SendTo", 8)
-        THE = uf & "SendTo"
-        LWL.SubItems.Add(THE)
+        FolderPath = uf & "SendTo"
+        LWL.SubItems.Add(FolderPath)
 
         LWL = ListW.Items.Add("Start Menu", 45)
-        THE = uf & "Start Menu"
-        LWL.SubItems.Add(THE)
+        FolderPath = uf & "Start Menu"
+        LWL.SubItems.Add(FolderPath)
 
         LWL = ListW.Items.Add("Programs", 8)
-        THE = uf & "Start Menu\Programs"
-        LWL.SubItems.Add(THE)
+        FolderPath = uf & "Start Menu\Programs"
+        LWL.SubItems.Add(FolderPath)
 
         LWL = ListW.Items.Add("Accessories", 8)
-        THE = uf & "Start Menu\Programs\Accessories"
-        LWL.SubItems.Add(THE)
+        FolderPath = uf & "Start Menu\Programs\Accessories"
+        LWL.SubItems.Add(FolderPath)
 
         LWL = ListW.Items.Add("Startup", 8)
-        THE = uf & "Start Menu\Programs\Startup"
-        LWL.SubItems.Add(THE)
+        FolderPath = uf & "Start Menu\Programs\Startup"
+        LWL.SubItems.Add(FolderPath)
 
         LWL = ListW.Items.Add("Templates", 8)
-        THE = uf & "Templates"
-        LWL.SubItems.Add(THE)
+        FolderPath = uf & "Templates"
+        LWL.SubItems.Add(FolderPath)
 
         LWL = ListW.Items.Add("VSWebCache", 8)
-        THE = uf & "VSWebCache"
-        LWL.SubItems.Add(THE)
+        FolderPath = uf & "VSWebCache"
+        LWL.SubItems.Add(FolderPath)
 
         LWL = ListW.Items.Add("Windows", 8)
-        THE = uf & "WINDOWS"
-        LWL.SubItems.Add(THE)
+        FolderPath = uf & "WINDOWS"
+        LWL.SubItems.Add(FolderPath)
 
         LWL = ListW.Items.Add("History", 8)
-        THE = uf & "Local Settings\History"
-        LWL.SubItems.Add(THE)
+        FolderPath = uf & "Local Settings\History"
+        LWL.SubItems.Add(FolderPath)
 
         LWL = ListW.Items.Add("Temp", 8)
-        THE = uf & "Local Settings\Temp"
-        LWL.SubItems.Add(THE)
+        FolderPath = uf & "Local Settings\Temp"
+        LWL.SubItems.Add(FolderPath)
 
         LWL = ListW.Items.Add("Temporary Internet Files", 8)
-        THE = uf & "Local Settings\Temporary Internet Files"
-        LWL.SubItems.Add(THE)
+        FolderPath = uf & "Local Settings\Temporary Internet Files"
+        LWL.SubItems.Add(FolderPath)
 
         LWL = ListW.Items.Add("CD Burning", 8)
-        THE = uf & "Local Settings\Application Data\Microsoft\CD Burning"
-        LWL.SubItems.Add(THE)
+        FolderPath = uf & "Local Settings\Application Data\Microsoft\CD Burning"
+        LWL.SubItems.Add(FolderPath)
 
         LWL = ListW.Items.Add("Address Book", 8)
-        THE = uf & "Application Data\Microsoft\Address Book"
-        LWL.SubItems.Add(THE)
+        FolderPath = uf & "Application Data\Microsoft\Address Book"
+        LWL.SubItems.Add(FolderPath)
 
         LWL = ListW.Items.Add("Microsoft", 8)
-        THE = uf & "Application Data\Microsoft"
-        LWL.SubItems.Add(THE)
+        FolderPath = uf & "Application Data\Microsoft"
+        LWL.SubItems.Add(FolderPath)
 
         LWL = ListW.Items.Add("LS Microsoft", 8)
-        THE = uf & "Local Settings\Application Data\Microsoft"
-        LWL.SubItems.Add(THE)
+        FolderPath = uf & "Local Settings\Application Data\Microsoft"
+        LWL.SubItems.Add(FolderPath)
 
         LWL = ListW.Items.Add("Administrative Tools", 8)
-        THE = uf & "Start Menu\Programs\Administrative Tools"
-        LWL.SubItems.Add(THE)
+        FolderPath = uf & "Start Menu\Programs\Administrative Tools"
+        LWL.SubItems.Add(FolderPath)
 
         ' A blank row with an empty second column separates one user's block from the next.
         LWL = ListW.Items.Add("")
