@@ -274,9 +274,9 @@ Partial Public Class fMain
         Me.Cursor = Cursors.Default
     End Sub
 
-    Private Sub OpenDir(ByVal Index As String)
+    Private Sub OpenDir(ByVal FilePath As String)
         Me.Cursor = Cursors.WaitCursor
-        Dim f As Process = Process.Start(Index)
+        Dim f As Process = Process.Start(FilePath)
         ProBar.Value = ProBar.Maximum
         Me.Cursor = Cursors.Default
     End Sub

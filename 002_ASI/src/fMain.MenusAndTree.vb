@@ -273,20 +273,20 @@ L0:
     ''' </summary>
     Private Sub UNi1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles UNi1.Click
         Dim Name As String
-        Dim Value As String
-        Dim RegStr As String
+        Dim Hive As String
+        Dim RunType As String
         Select Case WListSTR
             Case "Shares"
                 FindFolderToShare()
             Case "FromRegistry"
-                ' This depends on the StartUp list layout: name in the first column, value in
-                ' column 1, registry location in column 2. Note the argument order DeleteStartUp
-                ' expects: value, location, name. With no row selected there is nothing to delete.
+                ' This depends on the StartUp list layout: name in the first column, hive in
+                ' column 1, run type in column 2. Note the argument order DeleteStartUp
+                ' expects: hive, run type, name. With no row selected there is nothing to delete.
                 If ListW.SelectedItems.Count = 0 Then Exit Sub
-                Value = ListW.SelectedItems(0).SubItems(1).Text.ToString
-                RegStr = ListW.SelectedItems(0).SubItems(2).Text.ToString
+                Hive = ListW.SelectedItems(0).SubItems(1).Text.ToString
+                RunType = ListW.SelectedItems(0).SubItems(2).Text.ToString
                 Name = ListW.SelectedItems(0).Text.ToString
-                DeleteStartUp(Value, RegStr, Name)
+                DeleteStartUp(Hive, RunType, Name)
         End Select
     End Sub
 

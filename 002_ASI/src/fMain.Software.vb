@@ -223,7 +223,7 @@ Partial Public Class fMain
 		
 		Dim L1, L2, L3, L4, L5, L6 As Long
 		Dim ER3, ER4, ER5, ER6, ER7, ER8 As System.Exception
-		Dim iRead, jRead, kRead, a0, a1, a2 As Integer
+		Dim iRead, jRead, kRead, lRead, mRead, nRead As Integer
 		
 		' Each key has its own Try, so a missing key or a read failure skips only that key and the
 		' other lists still load.
@@ -268,36 +268,36 @@ Partial Public Class fMain
 		Try
 			ProBar.Value += 1
 			L4 = RKCUO.ValueCount
-			For a0 = 0 To L4 - 1
-				LWL = ListW.Items.Add(RKCUO.GetValueNames.GetValue(a0), 88)
+			For lRead = 0 To L4 - 1
+				LWL = ListW.Items.Add(RKCUO.GetValueNames.GetValue(lRead), 88)
 				LWL.SubItems.Add("Current User")
 				LWL.SubItems.Add("RunOnce")
-				LWL.SubItems.Add(RKCUO.GetValue(CStr(RKCUO.GetValueNames.GetValue(a0)), ""))
-			Next a0
+				LWL.SubItems.Add(RKCUO.GetValue(CStr(RKCUO.GetValueNames.GetValue(lRead)), ""))
+			Next lRead
 		Catch ER6
 		End Try
 		
 		Try
 			ProBar.Value += 1
 			L5 = RKLMO.ValueCount
-			For a1 = 0 To L5 - 1
-				LWL = ListW.Items.Add(RKLMO.GetValueNames.GetValue(a1), 88)
+			For mRead = 0 To L5 - 1
+				LWL = ListW.Items.Add(RKLMO.GetValueNames.GetValue(mRead), 88)
 				LWL.SubItems.Add("Local Machine")
 				LWL.SubItems.Add("RunOnce")
-				LWL.SubItems.Add(RKLMO.GetValue(CStr(RKLMO.GetValueNames.GetValue(a1)), ""))
-			Next a1
+				LWL.SubItems.Add(RKLMO.GetValue(CStr(RKLMO.GetValueNames.GetValue(mRead)), ""))
+			Next mRead
 		Catch ER7
 		End Try
 		
 		Try
 			ProBar.Value += 1
 			L6 = RKLMEO.ValueCount
-			For a2 = 0 To L6 - 1
-				LWL = ListW.Items.Add(RKLMEO.GetValueNames.GetValue(a2), 88)
+			For nRead = 0 To L6 - 1
+				LWL = ListW.Items.Add(RKLMEO.GetValueNames.GetValue(nRead), 88)
 				LWL.SubItems.Add("Local Machine")
 				LWL.SubItems.Add("RunOnceEx")
-				LWL.SubItems.Add(RKLMEO.GetValue(CStr(RKLMEO.GetValueNames.GetValue(a2)), ""))
-			Next a2
+				LWL.SubItems.Add(RKLMEO.GetValue(CStr(RKLMEO.GetValueNames.GetValue(nRead)), ""))
+			Next nRead
 		Catch ER8
 		End Try
 		

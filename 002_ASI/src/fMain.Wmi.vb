@@ -757,12 +757,12 @@ Partial Public Class fMain
                         ' The display name is the key's default value, with the "Class" value as a
                         ' fallback. If no key exists for the GUID, OpenSubKey returns Nothing and
                         ' this call throws.
-                        Dim n1 As String = CStr(RegKey.GetValue("", ""))
+                        Dim Category As String = CStr(RegKey.GetValue("", ""))
 
                         ' This fallback is used only when the default value is empty.
-                        If n1 = "" Then n1 = CStr(RegKey.GetValue("Class", ""))
+                        If Category = "" Then Category = CStr(RegKey.GetValue("Class", ""))
 
-                        LWL.SubItems.Add(n1)
+                        LWL.SubItems.Add(Category)
                         LWL.SubItems.Add(MO("Manufacturer"))
 
 

@@ -294,10 +294,10 @@ Public Class frmMore
     End Sub
 
     ''' <summary>
-    ''' index is a file path. Length throws if the file does not exist, after the name and directory
+    ''' FilePath is a file path. Length throws if the file does not exist, after the name and directory
     ''' rows are already in the list.
     ''' </summary>
-    Public Sub FileInfo(ByVal index As String)
+    Public Sub FileInfo(ByVal FilePath As String)
 
         Dim strB As String
         ListM.Items.Clear()
@@ -306,7 +306,7 @@ Public Class frmMore
         ListM.Columns.Add("Field", 230, HorizontalAlignment.Left)
         ListM.Columns.Add("Value", 500, HorizontalAlignment.Left)
 
-        Dim F As New System.IO.FileInfo(index)
+        Dim F As New System.IO.FileInfo(FilePath)
 
         LWL = ListM.Items.Add("File Name", 40)
         LWL.SubItems.Add(F.Name.ToString)
@@ -338,10 +338,10 @@ Public Class frmMore
     End Sub
 
     ''' <summary>
-    ''' index is a printer name. Rows are added only when it exactly equals an entry of
+    ''' PrinterName is a printer name. Rows are added only when it exactly equals an entry of
     ''' InstalledPrinters; otherwise the list stays empty.
     ''' </summary>
-    Public Sub PrinterDetails(ByVal index As String)
+    Public Sub PrinterDetails(ByVal PrinterName As String)
 
         ListM.Items.Clear()
 
@@ -360,10 +360,10 @@ Public Class frmMore
             Dim A As Integer, N1 As Integer, B As Boolean
 
             For A = 0 To Z.Count - 1
-                If Z(A).ToString = index Then
+                If Z(A).ToString = PrinterName Then
                     ' Setting PrinterName makes the properties read below describe that printer
                     ' instead of the default one.
-                    .PrinterSettings.PrinterName = index
+                    .PrinterSettings.PrinterName = PrinterName
 
                     LWL = ListM.Items.Add("Can Duplex")
                     LWL.SubItems.Add(.PrinterSettings.CanDuplex.ToString)
