@@ -268,7 +268,7 @@ Partial Public Class fMain
             MsgBox("Could not find folder path!", MsgBoxStyle.Critical, "Critical error!")
             Exit Sub
         End If
-        Dim f As Process = Process.Start(FolderPath)
+        Process.Start(FolderPath)
         ' This only marks the action as done. Maximum is left as the current view set it.
         ProBar.Value = ProBar.Maximum
         Me.Cursor = Cursors.Default
@@ -276,7 +276,7 @@ Partial Public Class fMain
 
     Private Sub OpenDir(ByVal FilePath As String)
         Me.Cursor = Cursors.WaitCursor
-        Dim f As Process = Process.Start(FilePath)
+        Process.Start(FilePath)
         ProBar.Value = ProBar.Maximum
         Me.Cursor = Cursors.Default
     End Sub

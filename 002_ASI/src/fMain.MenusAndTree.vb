@@ -122,8 +122,7 @@ Partial Public Class fMain
         ' ignored silently.
         On Error GoTo L0
         Dim strMes As String
-        Dim ST1 As String = UniBut1.Text
-        Select Case ST1
+        Select Case UniBut1.Text
             Case "Show Message"
                 ' The event list must have at least eight columns. The message text is read from
                 ' column index 7.
@@ -359,8 +358,7 @@ L0:
         Dim intX As Integer
         ' Dispatch uses the node's display text. Renaming a tree node without changing its Case
         ' here leaves that node doing nothing.
-        Dim stTS As String = e.Node.Text
-        Select Case stTS
+        Select Case e.Node.Text
             Case "Using OS"
                 ' WListSTR records the current view, and the other handlers on this form switch on
                 ' it. Each value set here must match their Case strings character for character.

@@ -334,7 +334,7 @@ Partial Public Class fMain
                 Cursor = Cursors.WaitCursor
                 ' Process.Start with only a file name uses the shell in .NET Framework, so a
                 ' document opens in its associated program.
-                Dim PROC As Process = System.Diagnostics.Process.Start(FM.FileName)
+                System.Diagnostics.Process.Start(FM.FileName)
                 ProBar.Value = ProBar.Maximum
                 Cursor = Cursors.Default
             End If
@@ -434,7 +434,6 @@ Partial Public Class fMain
     ''' events on/off.
     ''' </summary>
     Private Sub SetPriority()
-        Dim Ff As Boolean = True
         Dim PID As String
         Dim PROC As Process
 
@@ -480,7 +479,7 @@ Partial Public Class fMain
         Select Case PROC.PriorityBoostEnabled
             Case Is = False
                 P8.Checked = True
-            Case Is = Ff
+            Case Is = True
                 P7.Checked = True
         End Select
 
@@ -489,7 +488,7 @@ Partial Public Class fMain
         Select Case PROC.EnableRaisingEvents
             Case Is = False
                 P10.Checked = True
-            Case Is = Ff
+            Case Is = True
                 P9.Checked = True
         End Select
 

@@ -373,8 +373,7 @@ Partial Public Class fMain
 	Private Sub FindFolderToShare()
 		Dim FBD As New FolderBrowserDialog
 		If FBD.ShowDialog() = Windows.Forms.DialogResult.OK Then
-			Dim nfolder As String = FBD.SelectedPath
-			NewShare(nfolder)
+			NewShare(FBD.SelectedPath)
 		End If
 		ProBar.Value = ProBar.Maximum
 	End Sub
