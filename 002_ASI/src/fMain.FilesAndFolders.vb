@@ -71,11 +71,11 @@ Partial Public Class fMain
             LWL = ListW.Items.Add("Folder Info")
 
             LWL = ListW.Items.Add("Folder Name", 17)
-            LWL.SubItems.Add(dirInfo.Name.ToString)
+            LWL.SubItems.Add(dirInfo.Name)
             ProBar.Value += 1
 
             LWL = ListW.Items.Add("Folder Path", 17)
-            LWL.SubItems.Add(dirInfo.FullName.ToString)
+            LWL.SubItems.Add(dirInfo.FullName)
             ProBar.Value += 1
 
             LWL = ListW.Items.Add("Creation Time", 17)
@@ -93,11 +93,11 @@ Partial Public Class fMain
             LWL = ListW.Items.Add("Parent Folder", 17)
             ' Parent is Nothing when the chosen folder is a drive root: this line and the Parent
             ' Folder Info rows are then left empty.
-            LWL.SubItems.Add(dirInfo.Parent?.Name.ToString)
+            LWL.SubItems.Add(dirInfo.Parent?.Name)
             ProBar.Value += 1
 
             LWL = ListW.Items.Add("Root Folder", 17)
-            LWL.SubItems.Add(dirInfo.Root.Name.ToString)
+            LWL.SubItems.Add(dirInfo.Root.Name)
             ProBar.Value += 1
 
             LWL = ListW.Items.Add("")
@@ -105,7 +105,7 @@ Partial Public Class fMain
             LWL = ListW.Items.Add("Parent Folder Info")
 
             LWL = ListW.Items.Add("Folder Name", 17)
-            LWL.SubItems.Add(dirInfo.Parent?.Name.ToString)
+            LWL.SubItems.Add(dirInfo.Parent?.Name)
             ProBar.Value += 1
 
             LWL = ListW.Items.Add("Creation Time", 17)
@@ -125,7 +125,7 @@ Partial Public Class fMain
             LWL = ListW.Items.Add("Root Folder Info")
 
             LWL = ListW.Items.Add("Root Name", 17)
-            LWL.SubItems.Add(dirInfo.Root.Name.ToString)
+            LWL.SubItems.Add(dirInfo.Root.Name)
             ProBar.Value += 1
 
             LWL = ListW.Items.Add("Creation Time", 17)

@@ -216,7 +216,7 @@ Partial Public Class fMain
             Dim Folder As New FolderBrowserDialog
             ' A tree node must be selected; its text becomes both the file name and the report
             ' subject.
-            Dim Selected As String = TreeHS.SelectedNode.Text.ToString
+            Dim Selected As String = TreeHS.SelectedNode.Text
             ProBar.Value += 1
 
             If Folder.ShowDialog = Windows.Forms.DialogResult.OK Then

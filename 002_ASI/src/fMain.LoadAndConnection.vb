@@ -33,7 +33,7 @@ Partial Public Class fMain
 
         OSPlatform = Environment.OSVersion.Platform.ToString
 
-        HostName = Net.Dns.GetHostName().ToString
+        HostName = Net.Dns.GetHostName()
         ' Only the first resolved address is kept.
         IP = Net.Dns.GetHostByName(HostName).AddressList(0).ToString
 

@@ -282,9 +282,9 @@ L0:
                 ' column 1, run type in column 2. Note the argument order DeleteStartUp
                 ' expects: hive, run type, name. With no row selected there is nothing to delete.
                 If ListW.SelectedItems.Count = 0 Then Exit Sub
-                Hive = ListW.SelectedItems(0).SubItems(1).Text.ToString
-                RunType = ListW.SelectedItems(0).SubItems(2).Text.ToString
-                Name = ListW.SelectedItems(0).Text.ToString
+                Hive = ListW.SelectedItems(0).SubItems(1).Text
+                RunType = ListW.SelectedItems(0).SubItems(2).Text
+                Name = ListW.SelectedItems(0).Text
                 DeleteStartUp(Hive, RunType, Name)
         End Select
     End Sub

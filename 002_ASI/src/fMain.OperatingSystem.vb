@@ -243,7 +243,7 @@ Partial Public Class fMain
     Public Sub LoadGroups(ByVal gu As String, ByVal ind As Integer)
         ProBar.Value = 0
         Me.Cursor = Cursors.WaitCursor
-        Dim strCname As String = System.Windows.Forms.SystemInformation.ComputerName.ToString
+        Dim strCname As String = System.Windows.Forms.SystemInformation.ComputerName
         ' The WinNT provider lists the local machine's accounts and groups as its children.
         Dim objDirEntry As New DirectoryEntry("WinNT://" & UCase(strCname), _
                   "", "", AuthenticationTypes.None)

@@ -240,7 +240,7 @@ Partial Public Class fMain
         ListW.Columns.Add("Events Count", 150, HorizontalAlignment.Left)
 
         For Each Ev In Allevent
-            LWL = ListW.Items.Add(Ev.Log.ToString, 52)
+            LWL = ListW.Items.Add(Ev.Log, 52)
             LWL.SubItems.Add(Ev.Entries.Count.ToString)
         Next
         Cursor = Cursors.Default
@@ -271,7 +271,7 @@ Partial Public Class fMain
         ListW.Columns.Add("Event ID", 90, HorizontalAlignment.Left)
 
         For Each Ev As EventLog In Allevent
-            STRARR = Ev.Log.ToString & "Vi"
+            STRARR = Ev.Log & "Vi"
             If STRARR = WListSTR Then
                 ' Value was reset to 0 above, so setting Maximum to the entry count lets one
                 ' increment per entry end exactly at Maximum. Zero entries is also valid.
@@ -585,8 +585,8 @@ Partial Public Class fMain
             Catch ex As System.ComponentModel.Win32Exception
             End Try
             Colection.Add(CurProcess, CStr(CurProcess.Id), Nothing, Nothing)
-            LWL = ListW.Items.Add(CStr(CurProcess.ProcessName), 54)
-            LWL.SubItems.Add(CStr(CurProcess.MainWindowTitle))
+            LWL = ListW.Items.Add(CurProcess.ProcessName, 54)
+            LWL.SubItems.Add(CurProcess.MainWindowTitle)
             LWL.SubItems.Add(CStr(CurProcess.Responding))
             Try
                 LWL.SubItems.Add(CStr(CurProcess.StartTime))
@@ -730,10 +730,10 @@ Partial Public Class fMain
             ' Keys are the 1-based position of the service in this snapshot, for example "1" for
             ' AllServices(0). They are not tied to the service name.
             Colection.Add(CurService, CStr(J + 1), Nothing, Nothing)
-            LWL = ListW.Items.Add(CStr(CurService.DisplayName), 83)
-            LWL.SubItems.Add(CStr(CurService.ServiceName))
-            LWL.SubItems.Add(CStr(CurService.Status.ToString))
-            LWL.SubItems.Add(CStr(CurService.ServiceType.ToString))
+            LWL = ListW.Items.Add(CurService.DisplayName, 83)
+            LWL.SubItems.Add(CurService.ServiceName)
+            LWL.SubItems.Add(CurService.Status.ToString)
+            LWL.SubItems.Add(CurService.ServiceType.ToString)
             ' This fifth subitem has no column header. It carries the Colection key that the
             ' service and driver actions read back.
             LWL.SubItems.Add(CStr(J + 1))
@@ -897,10 +897,10 @@ Partial Public Class fMain
             ' As in LoadServices: the 1-based position is the Colection key, kept in subitem 4,
             ' which the driver actions and MoreDriver read back.
             Colection.Add(CurDriver, CStr(J + 1), Nothing, Nothing)
-            LWL = ListW.Items.Add(CStr(CurDriver.DisplayName), 26)
-            LWL.SubItems.Add(CStr(CurDriver.ServiceName))
-            LWL.SubItems.Add(CStr(CurDriver.Status.ToString))
-            LWL.SubItems.Add(CStr(CurDriver.ServiceType.ToString))
+            LWL = ListW.Items.Add(CurDriver.DisplayName, 26)
+            LWL.SubItems.Add(CurDriver.ServiceName)
+            LWL.SubItems.Add(CurDriver.Status.ToString)
+            LWL.SubItems.Add(CurDriver.ServiceType.ToString)
             LWL.SubItems.Add(CStr(J + 1))
         Next
 

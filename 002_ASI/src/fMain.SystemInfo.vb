@@ -203,7 +203,7 @@ Partial Public Class fMain
         LWL.SubItems.Add(System.Windows.Forms.SystemInformation.MenuFont.Italic.ToString)
 
         LWL = ListW.Items.Add("MenuFont: Name", 76)
-        LWL.SubItems.Add(System.Windows.Forms.SystemInformation.MenuFont.Name.ToString)
+        LWL.SubItems.Add(System.Windows.Forms.SystemInformation.MenuFont.Name)
 
         LWL = ListW.Items.Add("MenuFont: Size In Points", 76)
         LWL.SubItems.Add(System.Windows.Forms.SystemInformation.MenuFont.SizeInPoints.ToString)

@@ -67,7 +67,7 @@ Partial Public Class fMain
                 ProBar.Maximum = pbm
 
                 LWL = ListW.Items.Add("Operating System", 36)
-                LWL.SubItems.Add(CStr(MOCL.Current.Properties("Caption").Value.ToString))
+                LWL.SubItems.Add(MOCL.Current.Properties("Caption").Value.ToString)
                 ProBar.Value += 1
 
                 LWL = ListW.Items.Add("Service pack", 36)
@@ -75,31 +75,31 @@ Partial Public Class fMain
                 ProBar.Value += 1
 
                 LWL = ListW.Items.Add("Computer Name", 36)
-                LWL.SubItems.Add(CStr(MOCL.Current.Properties("CSName").Value.ToString))
+                LWL.SubItems.Add(MOCL.Current.Properties("CSName").Value.ToString)
                 ProBar.Value += 1
 
                 LWL = ListW.Items.Add("Number Of Processes", 36)
-                LWL.SubItems.Add(CStr(MOCL.Current.Properties("NumberOfProcesses").Value.ToString))
+                LWL.SubItems.Add(MOCL.Current.Properties("NumberOfProcesses").Value.ToString)
                 ProBar.Value += 1
 
                 LWL = ListW.Items.Add("Organization", 36)
-                LWL.SubItems.Add(CStr(MOCL.Current.Properties("Organization").Value.ToString))
+                LWL.SubItems.Add(MOCL.Current.Properties("Organization").Value.ToString)
                 ProBar.Value += 1
 
                 LWL = ListW.Items.Add("Serial Number", 36)
-                LWL.SubItems.Add(CStr(MOCL.Current.Properties("SerialNumber").Value.ToString))
+                LWL.SubItems.Add(MOCL.Current.Properties("SerialNumber").Value.ToString)
                 ProBar.Value += 1
 
                 LWL = ListW.Items.Add("OS Version", 36)
-                LWL.SubItems.Add(CStr(MOCL.Current.Properties("Version").Value.ToString))
+                LWL.SubItems.Add(MOCL.Current.Properties("Version").Value.ToString)
                 ProBar.Value += 1
 
                 LWL = ListW.Items.Add("Manufacturer", 36)
-                LWL.SubItems.Add(CStr(MOCL.Current.Properties("Manufacturer").Value.ToString))
+                LWL.SubItems.Add(MOCL.Current.Properties("Manufacturer").Value.ToString)
                 ProBar.Value += 1
 
                 LWL = ListW.Items.Add("Registered User", 36)
-                LWL.SubItems.Add(CStr(MOCL.Current.Properties("RegisteredUser").Value.ToString))
+                LWL.SubItems.Add(MOCL.Current.Properties("RegisteredUser").Value.ToString)
                 ProBar.Value += 1
 
             Case "BIOS"
@@ -108,15 +108,15 @@ Partial Public Class fMain
 
                 ' Every BIOS row uses image index 23.
                 LWL = ListW.Items.Add("Manufacturer", 23)
-                LWL.SubItems.Add(CStr(MOCL.Current.Properties("Manufacturer").Value.ToString))
+                LWL.SubItems.Add(MOCL.Current.Properties("Manufacturer").Value.ToString)
                 ProBar.Value += 1
 
                 LWL = ListW.Items.Add("SM BIOS Present", 23)
-                LWL.SubItems.Add(CStr(MOCL.Current.Properties("SMBIOSPresent").Value.ToString))
+                LWL.SubItems.Add(MOCL.Current.Properties("SMBIOSPresent").Value.ToString)
                 ProBar.Value += 1
 
                 LWL = ListW.Items.Add("SM BIOS Version", 23)
-                LWL.SubItems.Add(CStr(MOCL.Current.Properties("SMBIOSBIOSVersion").Value.ToString))
+                LWL.SubItems.Add(MOCL.Current.Properties("SMBIOSBIOSVersion").Value.ToString)
                 ProBar.Value += 1
 
             Case "Share"

@@ -309,11 +309,11 @@ Public Class frmMore
         Dim F As New System.IO.FileInfo(FilePath)
 
         LWL = ListM.Items.Add("File Name", 40)
-        LWL.SubItems.Add(F.Name.ToString)
+        LWL.SubItems.Add(F.Name)
         LWL = ListM.Items.Add("File Path", 40)
-        LWL.SubItems.Add(F.FullName.ToString)
+        LWL.SubItems.Add(F.FullName)
         LWL = ListM.Items.Add("Directory Name", 40)
-        LWL.SubItems.Add(F.DirectoryName.ToString)
+        LWL.SubItems.Add(F.DirectoryName)
         LWL = ListM.Items.Add("File Size(Bytes)", 40)
         strB = F.Length
         LWL.SubItems.Add(strB)
@@ -360,7 +360,7 @@ Public Class frmMore
             Dim A As Integer, N1 As Integer, B As Boolean
 
             For A = 0 To Z.Count - 1
-                If Z(A).ToString = PrinterName Then
+                If Z(A) = PrinterName Then
                     ' Setting PrinterName makes the properties read below describe that printer
                     ' instead of the default one.
                     .PrinterSettings.PrinterName = PrinterName
