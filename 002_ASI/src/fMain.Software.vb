@@ -142,7 +142,7 @@ Partial Public Class fMain
 			RK.SetValue(NI.Name, NI.FullName)
 		Catch ex As Exception
 			Cursor = System.Windows.Forms.Cursors.Default
-			MsgBox(ex.ToString, 16, "Critical Error")
+			MsgBox(ex.ToString, MsgBoxStyle.Critical, "Critical Error")
 		End Try
 		
 		StartUp()
@@ -158,7 +158,7 @@ Partial Public Class fMain
 		Dim RK As RegistryKey
 		
 		' Button style 1 is OK/Cancel, and a result of 1 means OK. Nothing is touched on Cancel.
-		If MsgBox("Are you sure you want to delete this StartUp?", 1, "Deleting StartUp") = 1 Then
+		If MsgBox("Are you sure you want to delete this StartUp?", MsgBoxStyle.OkCancel, "Deleting StartUp") = MsgBoxResult.Ok Then
 			
 			Cursor = System.Windows.Forms.Cursors.WaitCursor
 			
@@ -177,7 +177,7 @@ Partial Public Class fMain
 				RK.DeleteValue(name)
 			Catch ex As Exception
 				Cursor = System.Windows.Forms.Cursors.Default
-				MsgBox(ex.ToString, 16, "Critical Error")
+				MsgBox(ex.ToString, MsgBoxStyle.Critical, "Critical Error")
 			End Try
 			
 			' Reloads the list so the deleted entry disappears before the key is closed.
@@ -320,7 +320,7 @@ Partial Public Class fMain
 	
 	Private Function NewShare(ByVal path As String)
 		
-		If path = Nothing Then MsgBox("Folder Path is Wrong", 48, "Folder Path!")
+		If path = Nothing Then MsgBox("Folder Path is Wrong", MsgBoxStyle.Exclamation, "Folder Path!")
 		Dim _folder As DirectoryInfo = New DirectoryInfo(path)
 		
 		Dim DObj As ManagementClass = New ManagementClass(Nothing, _
@@ -328,7 +328,7 @@ Partial Public Class fMain
 		Nothing)
 		
 		If path = Nothing Or _folder.Exists = False Then
-			MsgBox("Folder Path is Wrong", 48, "Folder Path!")
+			MsgBox("Folder Path is Wrong", MsgBoxStyle.Exclamation, "Folder Path!")
 		Else
 			Cursor = System.Windows.Forms.Cursors.WaitCursor
 			Dim objMePa As ManagementBaseObject, objMe As ManagementBaseObject
@@ -350,14 +350,14 @@ Partial Public Class fMain
 				' ReturnValue 0 is success; any other code (2 access denied, 9 invalid name, 22
 				' duplicate share ...) means that nothing was shared.
 				If Convert.ToInt32(objMe("ReturnValue")) = 0 Then
-					MsgBox("This Folder is now Shared!", 64, "Making New Share is Completed!")
+					MsgBox("This Folder is now Shared!", MsgBoxStyle.Information, "Making New Share is Completed!")
 				Else
 					Cursor = System.Windows.Forms.Cursors.Default
-					MsgBox("This Folder could not be shared! (Error " & objMe("ReturnValue").ToString & ")", 16, "Making New Share")
+					MsgBox("This Folder could not be shared! (Error " & objMe("ReturnValue").ToString & ")", MsgBoxStyle.Critical, "Making New Share")
 				End If
 			Catch ex As Exception
 				Cursor = System.Windows.Forms.Cursors.Default
-				MsgBox(ex.ToString, 16, "Making New Share")
+				MsgBox(ex.ToString, MsgBoxStyle.Critical, "Making New Share")
 			End Try
 			
 			Cursor = System.Windows.Forms.Cursors.Default
@@ -515,7 +515,7 @@ Partial Public Class fMain
 			Shell(ListW.SelectedItems(0).SubItems(3).Text, AppWinStyle.NormalFocus, True)
 		Catch ex As Exception
 			ProBar.Value = ProBar.Maximum
-			MsgBox(ex.Message, 16, "Critical Error")
+			MsgBox(ex.Message, MsgBoxStyle.Critical, "Critical Error")
 		End Try
 		
 		ProBar.Value = ProBar.Maximum
@@ -552,7 +552,7 @@ Partial Public Class fMain
 			Shell(MainDisk & "\WINDOWS\system32\control.exe hdwwiz.cpl", AppWinStyle.MinimizedFocus)
 		Catch ex As Exception
 			ProBar.Value = ProBar.Maximum
-			MsgBox(ex.ToString, 16, "Critical Error")
+			MsgBox(ex.ToString, MsgBoxStyle.Critical, "Critical Error")
 		End Try
 		
 		ProBar.Value = ProBar.Maximum
