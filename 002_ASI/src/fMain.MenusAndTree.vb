@@ -355,7 +355,6 @@ L0:
         ' one.
         Timer.Stop()
         Timer.Enabled = False
-        Dim intX As Integer
         ' Dispatch uses the node's display text. Renaming a tree node without changing its Case
         ' here leaves that node doing nothing.
         Select Case e.Node.Text

@@ -19,8 +19,6 @@ Partial Public Class fMain
 	
 	Public Sub RegionInfo()
 		
-		Dim RI As Globalization.RegionInfo
-		
 		Cursor = System.Windows.Forms.Cursors.WaitCursor
 		ListW.Visible = True
 		ListW.Items.Clear()
@@ -57,8 +55,6 @@ Partial Public Class fMain
 	End Sub
 	
 	Public Sub CultureInfo()
-		
-		Dim CI As Globalization.CultureInfo
 		
 		Cursor = System.Windows.Forms.Cursors.WaitCursor
 		ListW.Visible = True
@@ -99,9 +95,6 @@ Partial Public Class fMain
 	End Sub
 	
 	Public Sub TimeZoneInfo()
-		
-		Dim GCal As Globalization.GregorianCalendar
-		Dim CurrentTimeZone As TimeZone
 		
 		Cursor = System.Windows.Forms.Cursors.WaitCursor
 		ListW.Visible = True

@@ -118,7 +118,7 @@ Public Class frmMore
     ''' </summary>
     Public Sub LoadModules(ByVal Index As String)
 
-        Dim I As Integer, Z As Integer, Item As System.Diagnostics.Process, A As System.Diagnostics.Process, ZW As ProcessModule
+        Dim I As Integer, Item As System.Diagnostics.Process, A As System.Diagnostics.Process, ZW As ProcessModule
 
         Dim Pr() As Process = Process.GetProcesses
         If Colection.Count > 0 Then
@@ -226,9 +226,7 @@ Public Class frmMore
     Public Sub MoreService(ByVal index As Integer)
 
         Dim SS1() As System.ServiceProcess.ServiceController = ServiceController.GetServices
-        Dim I As Integer, Item As System.ServiceProcess.ServiceController, A As System.ServiceProcess.ServiceController
-
-        Dim Bool As Boolean
+        Dim I As Integer, A As System.ServiceProcess.ServiceController
         If Colection.Count > 0 Then
             For I = 1 To Colection.Count
                 Colection.Remove(1)
@@ -264,9 +262,7 @@ Public Class frmMore
     Public Sub MoreDriver(ByVal index As Integer)
 
         Dim SS1() As System.ServiceProcess.ServiceController = ServiceController.GetDevices
-        Dim I As Integer, Item As System.ServiceProcess.ServiceController, A As System.ServiceProcess.ServiceController
-
-        Dim Bool As Boolean
+        Dim I As Integer, A As System.ServiceProcess.ServiceController
         If Colection.Count > 0 Then
             For I = 1 To Colection.Count
                 Colection.Remove(1)
@@ -349,15 +345,15 @@ Public Class frmMore
         ListM.Columns.Add("Field", 120, HorizontalAlignment.Left)
         ListM.Columns.Add("Value", 70, HorizontalAlignment.Left)
 
-        Dim I As Integer, xPrintSettings As New System.Drawing.Printing.PageSettings
+        Dim xPrintSettings As New System.Drawing.Printing.PageSettings
         Dim Z As System.Drawing.Printing.PrinterSettings.StringCollection
 
         Z = PrinterSettings.InstalledPrinters
-        Dim xPage As New System.Drawing.Printing.PageSettings, Succes As Boolean
+        Dim xPage As New System.Drawing.Printing.PageSettings
 
 
         With xPage
-            Dim A As Integer, N1 As Integer, B As Boolean
+            Dim A As Integer
 
             For A = 0 To Z.Count - 1
                 If Z(A) = PrinterName Then
