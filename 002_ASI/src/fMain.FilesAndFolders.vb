@@ -289,7 +289,7 @@ Partial Public Class fMain
 
         ' Only "User" lists the subfolders: "Common" and "Other" need no "Documents and Settings"
         ' under MainDisk.
-        Dim FracSubDir As System.IO.DirectoryInfo() = If(w = "User", dirInfo.GetDirectories, Nothing)
+        Dim ProfileDirs As System.IO.DirectoryInfo() = If(w = "User", dirInfo.GetDirectories, Nothing)
 
         With Me
             ListW.Visible = True
@@ -349,7 +349,7 @@ Partial Public Class fMain
                 Case "User"
                     dirInfo = New System.IO.DirectoryInfo(MainDisk & "Documents and Settings\")
 
-                    For Each di As System.IO.DirectoryInfo In FracSubDir
+                    For Each di As System.IO.DirectoryInfo In ProfileDirs
                         File = di.Name
                         Select Case File
                             ' These profile folders are left out because they are not user
@@ -760,7 +760,7 @@ Partial Public Class fMain
         ' GetFiles runs before the list is cleared, so a missing Fonts folder throws while the
         ' previous view is still shown. Every file in the folder is listed, whatever its
         ' extension.
-        Dim FracFile As System.IO.FileInfo() = dirInfo.GetFiles
+        Dim FontFiles As System.IO.FileInfo() = dirInfo.GetFiles
 
         With Me
 
@@ -771,7 +771,7 @@ Partial Public Class fMain
             ListW.Columns.Add("Creation Time", 150, HorizontalAlignment.Left)
             ListW.Columns.Add("Last Access Time", 150, HorizontalAlignment.Left)
 
-            For Each FileRead In FracFile
+            For Each FileRead In FontFiles
                 LWL = ListW.Items.Add(FileRead.Name, 121)
                 LWL.SubItems.Add(CStr(FileRead.CreationTime))
                 LWL.SubItems.Add(CStr(FileRead.LastAccessTime))

@@ -251,7 +251,7 @@ Partial Public Class fMain
         UniBut1.Text = "Show Message"
         UniBut1.Visible = True
         Dim Allevent() As EventLog
-        Dim STRARR As String
+        Dim LogView As String
 
         ' Every log is fetched, but only the one matching WListSTR is listed. With no match the
         ' list stays empty and the bar is simply filled.
@@ -271,8 +271,8 @@ Partial Public Class fMain
         ListW.Columns.Add("Event ID", 90, HorizontalAlignment.Left)
 
         For Each Ev As EventLog In Allevent
-            STRARR = Ev.Log & "Vi"
-            If STRARR = WListSTR Then
+            LogView = Ev.Log & "Vi"
+            If LogView = WListSTR Then
                 ' Value was reset to 0 above, so setting Maximum to the entry count lets one
                 ' increment per entry end exactly at Maximum. Zero entries is also valid.
                 ProBar.Maximum = Ev.Entries.Count
