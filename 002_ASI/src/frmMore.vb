@@ -118,7 +118,7 @@ Public Class frmMore
     ''' </summary>
     Public Sub LoadModules(ByVal Index As String)
 
-        Dim I As Integer, Z As Integer, Item As System.Diagnostics.Process, A As System.Diagnostics.Process, ZW As ProcessModule
+        Dim I As Integer, Item As System.Diagnostics.Process, A As System.Diagnostics.Process, ZW As ProcessModule
 
         Dim Pr() As Process = Process.GetProcesses
         If Colection.Count > 0 Then
@@ -226,9 +226,7 @@ Public Class frmMore
     Public Sub MoreService(ByVal index As Integer)
 
         Dim SS1() As System.ServiceProcess.ServiceController = ServiceController.GetServices
-        Dim I As Integer, Item As System.ServiceProcess.ServiceController, A As System.ServiceProcess.ServiceController
-
-        Dim Bool As Boolean
+        Dim I As Integer, A As System.ServiceProcess.ServiceController
         If Colection.Count > 0 Then
             For I = 1 To Colection.Count
                 Colection.Remove(1)
@@ -264,9 +262,7 @@ Public Class frmMore
     Public Sub MoreDriver(ByVal index As Integer)
 
         Dim SS1() As System.ServiceProcess.ServiceController = ServiceController.GetDevices
-        Dim I As Integer, Item As System.ServiceProcess.ServiceController, A As System.ServiceProcess.ServiceController
-
-        Dim Bool As Boolean
+        Dim I As Integer, A As System.ServiceProcess.ServiceController
         If Colection.Count > 0 Then
             For I = 1 To Colection.Count
                 Colection.Remove(1)
@@ -294,10 +290,10 @@ Public Class frmMore
     End Sub
 
     ''' <summary>
-    ''' index is a file path. Length throws if the file does not exist, after the name and directory
+    ''' FilePath is a file path. Length throws if the file does not exist, after the name and directory
     ''' rows are already in the list.
     ''' </summary>
-    Public Sub FileInfo(ByVal index As String)
+    Public Sub FileInfo(ByVal FilePath As String)
 
         Dim strB As String
         ListM.Items.Clear()
@@ -306,14 +302,14 @@ Public Class frmMore
         ListM.Columns.Add("Field", 230, HorizontalAlignment.Left)
         ListM.Columns.Add("Value", 500, HorizontalAlignment.Left)
 
-        Dim F As New System.IO.FileInfo(index)
+        Dim F As New System.IO.FileInfo(FilePath)
 
         LWL = ListM.Items.Add("File Name", 40)
-        LWL.SubItems.Add(F.Name.ToString)
+        LWL.SubItems.Add(F.Name)
         LWL = ListM.Items.Add("File Path", 40)
-        LWL.SubItems.Add(F.FullName.ToString)
+        LWL.SubItems.Add(F.FullName)
         LWL = ListM.Items.Add("Directory Name", 40)
-        LWL.SubItems.Add(F.DirectoryName.ToString)
+        LWL.SubItems.Add(F.DirectoryName)
         LWL = ListM.Items.Add("File Size(Bytes)", 40)
         strB = F.Length
         LWL.SubItems.Add(strB)
@@ -338,10 +334,10 @@ Public Class frmMore
     End Sub
 
     ''' <summary>
-    ''' index is a printer name. Rows are added only when it exactly equals an entry of
+    ''' PrinterName is a printer name. Rows are added only when it exactly equals an entry of
     ''' InstalledPrinters; otherwise the list stays empty.
     ''' </summary>
-    Public Sub PrinterDetails(ByVal index As String)
+    Public Sub PrinterDetails(ByVal PrinterName As String)
 
         ListM.Items.Clear()
 
@@ -349,21 +345,21 @@ Public Class frmMore
         ListM.Columns.Add("Field", 120, HorizontalAlignment.Left)
         ListM.Columns.Add("Value", 70, HorizontalAlignment.Left)
 
-        Dim I As Integer, xPrintSettings As New System.Drawing.Printing.PageSettings
+        Dim xPrintSettings As New System.Drawing.Printing.PageSettings
         Dim Z As System.Drawing.Printing.PrinterSettings.StringCollection
 
         Z = PrinterSettings.InstalledPrinters
-        Dim xPage As New System.Drawing.Printing.PageSettings, Succes As Boolean
+        Dim xPage As New System.Drawing.Printing.PageSettings
 
 
         With xPage
-            Dim A As Integer, N1 As Integer, B As Boolean
+            Dim A As Integer
 
             For A = 0 To Z.Count - 1
-                If Z(A).ToString = index Then
+                If Z(A) = PrinterName Then
                     ' Setting PrinterName makes the properties read below describe that printer
                     ' instead of the default one.
-                    .PrinterSettings.PrinterName = index
+                    .PrinterSettings.PrinterName = PrinterName
 
                     LWL = ListM.Items.Add("Can Duplex")
                     LWL.SubItems.Add(.PrinterSettings.CanDuplex.ToString)

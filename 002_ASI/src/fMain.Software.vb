@@ -19,8 +19,6 @@ Partial Public Class fMain
 	
 	Public Sub RegionInfo()
 		
-		Dim RI As Globalization.RegionInfo
-		
 		Cursor = System.Windows.Forms.Cursors.WaitCursor
 		ListW.Visible = True
 		ListW.Items.Clear()
@@ -32,13 +30,13 @@ Partial Public Class fMain
 		End With
 		
 		LWL = ListW.Items.Add("Current Region", 3)
-		LWL.SubItems.Add(Globalization.RegionInfo.CurrentRegion.Name.ToString)
+		LWL.SubItems.Add(Globalization.RegionInfo.CurrentRegion.Name)
 		LWL = ListW.Items.Add("Original Name", 3)
-		LWL.SubItems.Add(Globalization.RegionInfo.CurrentRegion.DisplayName.ToString)
+		LWL.SubItems.Add(Globalization.RegionInfo.CurrentRegion.DisplayName)
 		LWL = ListW.Items.Add("English Name", 3)
-		LWL.SubItems.Add(Globalization.RegionInfo.CurrentRegion.EnglishName.ToString)
+		LWL.SubItems.Add(Globalization.RegionInfo.CurrentRegion.EnglishName)
 		LWL = ListW.Items.Add("Currency Symbol", 3)
-		LWL.SubItems.Add(Globalization.RegionInfo.CurrentRegion.CurrencySymbol.ToString)
+		LWL.SubItems.Add(Globalization.RegionInfo.CurrentRegion.CurrencySymbol)
 		LWL = ListW.Items.Add("ISO Currency Symbol", 3)
 		LWL.SubItems.Add(Globalization.RegionInfo.CurrentRegion.ISOCurrencySymbol)
 		LWL = ListW.Items.Add("Three Letter Windows Region Name", 3)
@@ -58,8 +56,6 @@ Partial Public Class fMain
 	
 	Public Sub CultureInfo()
 		
-		Dim CI As Globalization.CultureInfo
-		
 		Cursor = System.Windows.Forms.Cursors.WaitCursor
 		ListW.Visible = True
 		ListW.Items.Clear()
@@ -71,7 +67,7 @@ Partial Public Class fMain
 		End With
 		
 		LWL = ListW.Items.Add("Current Culture", 86)
-		LWL.SubItems.Add(Globalization.CultureInfo.CurrentCulture.Name.ToString)
+		LWL.SubItems.Add(Globalization.CultureInfo.CurrentCulture.Name)
 		LWL = ListW.Items.Add("Original Name", 86)
 		LWL.SubItems.Add(Globalization.CultureInfo.CurrentCulture.DisplayName)
 		LWL = ListW.Items.Add("English Name", 86)
@@ -81,13 +77,13 @@ Partial Public Class fMain
 		LWL = ListW.Items.Add("Current UI Culture", 86)
 		LWL.SubItems.Add(Globalization.CultureInfo.CurrentUICulture.ToString)
 		LWL = ListW.Items.Add("Calendar Type", 86)
-		LWL.SubItems.Add(Globalization.CultureInfo.CurrentCulture.Calendar.GetType.Name.ToString)
+		LWL.SubItems.Add(Globalization.CultureInfo.CurrentCulture.Calendar.GetType.Name)
 		LWL = ListW.Items.Add("Two Letter ISO Language Name", 86)
-		LWL.SubItems.Add(Globalization.CultureInfo.CurrentCulture.TwoLetterISOLanguageName.ToString)
+		LWL.SubItems.Add(Globalization.CultureInfo.CurrentCulture.TwoLetterISOLanguageName)
 		LWL = ListW.Items.Add("Three Letter ISO Language Name", 86)
-		LWL.SubItems.Add(Globalization.CultureInfo.CurrentCulture.ThreeLetterISOLanguageName.ToString)
+		LWL.SubItems.Add(Globalization.CultureInfo.CurrentCulture.ThreeLetterISOLanguageName)
 		LWL = ListW.Items.Add("Three Letter Windows Language Name", 86)
-		LWL.SubItems.Add(Globalization.CultureInfo.CurrentCulture.ThreeLetterWindowsLanguageName.ToString)
+		LWL.SubItems.Add(Globalization.CultureInfo.CurrentCulture.ThreeLetterWindowsLanguageName)
 		LWL = ListW.Items.Add("Neutral Culture", 86)
 		LWL.SubItems.Add(Globalization.CultureInfo.CurrentCulture.IsNeutralCulture.ToString)
 		LWL = ListW.Items.Add("Use User Override", 86)
@@ -99,9 +95,6 @@ Partial Public Class fMain
 	End Sub
 	
 	Public Sub TimeZoneInfo()
-		
-		Dim GCal As Globalization.GregorianCalendar
-		Dim CurrentTimeZone As TimeZone
 		
 		Cursor = System.Windows.Forms.Cursors.WaitCursor
 		ListW.Visible = True
@@ -142,7 +135,7 @@ Partial Public Class fMain
 			RK.SetValue(NI.Name, NI.FullName)
 		Catch ex As Exception
 			Cursor = System.Windows.Forms.Cursors.Default
-			MsgBox(ex.ToString, 16, "Critical Error")
+			MsgBox(ex.ToString, MsgBoxStyle.Critical, "Critical Error")
 		End Try
 		
 		StartUp()
@@ -158,7 +151,7 @@ Partial Public Class fMain
 		Dim RK As RegistryKey
 		
 		' Button style 1 is OK/Cancel, and a result of 1 means OK. Nothing is touched on Cancel.
-		If MsgBox("Are you sure you want to delete this StartUp?", 1, "Deleting StartUp") = 1 Then
+		If MsgBox("Are you sure you want to delete this StartUp?", MsgBoxStyle.OkCancel, "Deleting StartUp") = MsgBoxResult.Ok Then
 			
 			Cursor = System.Windows.Forms.Cursors.WaitCursor
 			
@@ -177,7 +170,7 @@ Partial Public Class fMain
 				RK.DeleteValue(name)
 			Catch ex As Exception
 				Cursor = System.Windows.Forms.Cursors.Default
-				MsgBox(ex.ToString, 16, "Critical Error")
+				MsgBox(ex.ToString, MsgBoxStyle.Critical, "Critical Error")
 			End Try
 			
 			' Reloads the list so the deleted entry disappears before the key is closed.
@@ -223,7 +216,7 @@ Partial Public Class fMain
 		
 		Dim L1, L2, L3, L4, L5, L6 As Long
 		Dim ER3, ER4, ER5, ER6, ER7, ER8 As System.Exception
-		Dim iRead, jRead, kRead, a0, a1, a2 As Integer
+		Dim iRead, jRead, kRead, lRead, mRead, nRead As Integer
 		
 		' Each key has its own Try, so a missing key or a read failure skips only that key and the
 		' other lists still load.
@@ -268,36 +261,36 @@ Partial Public Class fMain
 		Try
 			ProBar.Value += 1
 			L4 = RKCUO.ValueCount
-			For a0 = 0 To L4 - 1
-				LWL = ListW.Items.Add(RKCUO.GetValueNames.GetValue(a0), 88)
+			For lRead = 0 To L4 - 1
+				LWL = ListW.Items.Add(RKCUO.GetValueNames.GetValue(lRead), 88)
 				LWL.SubItems.Add("Current User")
 				LWL.SubItems.Add("RunOnce")
-				LWL.SubItems.Add(RKCUO.GetValue(CStr(RKCUO.GetValueNames.GetValue(a0)), ""))
-			Next a0
+				LWL.SubItems.Add(RKCUO.GetValue(CStr(RKCUO.GetValueNames.GetValue(lRead)), ""))
+			Next lRead
 		Catch ER6
 		End Try
 		
 		Try
 			ProBar.Value += 1
 			L5 = RKLMO.ValueCount
-			For a1 = 0 To L5 - 1
-				LWL = ListW.Items.Add(RKLMO.GetValueNames.GetValue(a1), 88)
+			For mRead = 0 To L5 - 1
+				LWL = ListW.Items.Add(RKLMO.GetValueNames.GetValue(mRead), 88)
 				LWL.SubItems.Add("Local Machine")
 				LWL.SubItems.Add("RunOnce")
-				LWL.SubItems.Add(RKLMO.GetValue(CStr(RKLMO.GetValueNames.GetValue(a1)), ""))
-			Next a1
+				LWL.SubItems.Add(RKLMO.GetValue(CStr(RKLMO.GetValueNames.GetValue(mRead)), ""))
+			Next mRead
 		Catch ER7
 		End Try
 		
 		Try
 			ProBar.Value += 1
 			L6 = RKLMEO.ValueCount
-			For a2 = 0 To L6 - 1
-				LWL = ListW.Items.Add(RKLMEO.GetValueNames.GetValue(a2), 88)
+			For nRead = 0 To L6 - 1
+				LWL = ListW.Items.Add(RKLMEO.GetValueNames.GetValue(nRead), 88)
 				LWL.SubItems.Add("Local Machine")
 				LWL.SubItems.Add("RunOnceEx")
-				LWL.SubItems.Add(RKLMEO.GetValue(CStr(RKLMEO.GetValueNames.GetValue(a2)), ""))
-			Next a2
+				LWL.SubItems.Add(RKLMEO.GetValue(CStr(RKLMEO.GetValueNames.GetValue(nRead)), ""))
+			Next nRead
 		Catch ER8
 		End Try
 		
@@ -320,7 +313,7 @@ Partial Public Class fMain
 	
 	Private Function NewShare(ByVal path As String)
 		
-		If path = Nothing Then MsgBox("Folder Path is Wrong", 48, "Folder Path!")
+		If path = Nothing Then MsgBox("Folder Path is Wrong", MsgBoxStyle.Exclamation, "Folder Path!")
 		Dim _folder As DirectoryInfo = New DirectoryInfo(path)
 		
 		Dim DObj As ManagementClass = New ManagementClass(Nothing, _
@@ -328,7 +321,7 @@ Partial Public Class fMain
 		Nothing)
 		
 		If path = Nothing Or _folder.Exists = False Then
-			MsgBox("Folder Path is Wrong", 48, "Folder Path!")
+			MsgBox("Folder Path is Wrong", MsgBoxStyle.Exclamation, "Folder Path!")
 		Else
 			Cursor = System.Windows.Forms.Cursors.WaitCursor
 			Dim objMePa As ManagementBaseObject, objMe As ManagementBaseObject
@@ -350,14 +343,14 @@ Partial Public Class fMain
 				' ReturnValue 0 is success; any other code (2 access denied, 9 invalid name, 22
 				' duplicate share ...) means that nothing was shared.
 				If Convert.ToInt32(objMe("ReturnValue")) = 0 Then
-					MsgBox("This Folder is now Shared!", 64, "Making New Share is Completed!")
+					MsgBox("This Folder is now Shared!", MsgBoxStyle.Information, "Making New Share is Completed!")
 				Else
 					Cursor = System.Windows.Forms.Cursors.Default
-					MsgBox("This Folder could not be shared! (Error " & objMe("ReturnValue").ToString & ")", 16, "Making New Share")
+					MsgBox("This Folder could not be shared! (Error " & objMe("ReturnValue").ToString & ")", MsgBoxStyle.Critical, "Making New Share")
 				End If
 			Catch ex As Exception
 				Cursor = System.Windows.Forms.Cursors.Default
-				MsgBox(ex.ToString, 16, "Making New Share")
+				MsgBox(ex.ToString, MsgBoxStyle.Critical, "Making New Share")
 			End Try
 			
 			Cursor = System.Windows.Forms.Cursors.Default
@@ -373,8 +366,7 @@ Partial Public Class fMain
 	Private Sub FindFolderToShare()
 		Dim FBD As New FolderBrowserDialog
 		If FBD.ShowDialog() = Windows.Forms.DialogResult.OK Then
-			Dim nfolder As String = FBD.SelectedPath
-			NewShare(nfolder)
+			NewShare(FBD.SelectedPath)
 		End If
 		ProBar.Value = ProBar.Maximum
 	End Sub
@@ -516,7 +508,7 @@ Partial Public Class fMain
 			Shell(ListW.SelectedItems(0).SubItems(3).Text, AppWinStyle.NormalFocus, True)
 		Catch ex As Exception
 			ProBar.Value = ProBar.Maximum
-			MsgBox(ex.Message, 16, "Critical Error")
+			MsgBox(ex.Message, MsgBoxStyle.Critical, "Critical Error")
 		End Try
 		
 		ProBar.Value = ProBar.Maximum
@@ -553,7 +545,7 @@ Partial Public Class fMain
 			Shell(MainDisk & "\WINDOWS\system32\control.exe hdwwiz.cpl", AppWinStyle.MinimizedFocus)
 		Catch ex As Exception
 			ProBar.Value = ProBar.Maximum
-			MsgBox(ex.ToString, 16, "Critical Error")
+			MsgBox(ex.ToString, MsgBoxStyle.Critical, "Critical Error")
 		End Try
 		
 		ProBar.Value = ProBar.Maximum

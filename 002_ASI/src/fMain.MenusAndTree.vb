@@ -122,8 +122,7 @@ Partial Public Class fMain
         ' ignored silently.
         On Error GoTo L0
         Dim strMes As String
-        Dim ST1 As String = UniBut1.Text
-        Select Case ST1
+        Select Case UniBut1.Text
             Case "Show Message"
                 ' The event list must have at least eight columns. The message text is read from
                 ' column index 7.
@@ -148,9 +147,9 @@ L0:
     ''' </summary>
     Private Sub Nor_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Nor.Click
         On Error GoTo L0
-        ' str holds the path of the selected file. An empty or invalid path throws here and leads
+        ' CurrentPath holds the path of the selected file. An empty or invalid path throws here and leads
         ' to the error box.
-        Dim MysysFileInfo As New System.IO.FileInfo(str)
+        Dim MysysFileInfo As New System.IO.FileInfo(CurrentPath)
         MysysFileInfo.Attributes = FileAttributes.Normal
         ' This runs only after a successful set, so the attribute menu shows the file's new state.
         ' After a failure the menu is left as it was.
@@ -164,7 +163,7 @@ L0:
 
     Private Sub ReOn_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ReOn.Click
         On Error GoTo L0
-        Dim MysysFileInfo As New System.IO.FileInfo(str)
+        Dim MysysFileInfo As New System.IO.FileInfo(CurrentPath)
         MysysFileInfo.Attributes = FileAttributes.ReadOnly
         CheckAttribute()
         Exit Sub
@@ -176,7 +175,7 @@ L0:
 
     Private Sub Hidd_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Hidd.Click
         On Error GoTo L0
-        Dim MysysFileInfo As New System.IO.FileInfo(str)
+        Dim MysysFileInfo As New System.IO.FileInfo(CurrentPath)
         MysysFileInfo.Attributes = FileAttributes.Hidden
         CheckAttribute()
         Exit Sub
@@ -188,7 +187,7 @@ L0:
 
     Private Sub Sys_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Sys.Click
         On Error GoTo L0
-        Dim MysysFileInfo As New System.IO.FileInfo(str)
+        Dim MysysFileInfo As New System.IO.FileInfo(CurrentPath)
         MysysFileInfo.Attributes = FileAttributes.System
         CheckAttribute()
         Exit Sub
@@ -200,7 +199,7 @@ L0:
 
     Private Sub Offl_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Offl.Click
         On Error GoTo L0
-        Dim MysysFileInfo As New System.IO.FileInfo(str)
+        Dim MysysFileInfo As New System.IO.FileInfo(CurrentPath)
         MysysFileInfo.Attributes = FileAttributes.Offline
         CheckAttribute()
         Exit Sub
@@ -212,7 +211,7 @@ L0:
 
     Private Sub Temff_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Temff.Click
         On Error GoTo L0
-        Dim MysysFileInfo As New System.IO.FileInfo(str)
+        Dim MysysFileInfo As New System.IO.FileInfo(CurrentPath)
         MysysFileInfo.Attributes = FileAttributes.Temporary
         CheckAttribute()
         Exit Sub
@@ -224,7 +223,7 @@ L0:
 
     Private Sub Dev_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Dev.Click
         On Error GoTo L0
-        Dim MysysFileInfo As New System.IO.FileInfo(str)
+        Dim MysysFileInfo As New System.IO.FileInfo(CurrentPath)
         MysysFileInfo.Attributes = FileAttributes.Device
         CheckAttribute()
         Exit Sub
@@ -243,7 +242,7 @@ L0:
     Private Sub Comp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Comp.Click
         On Error GoTo L0
         ' FSCTL_SET_COMPRESSION (&H9C040) with COMPRESSION_FORMAT_DEFAULT (1).
-        Dim MysysFile As New FileStream(str, FileMode.Open, FileAccess.ReadWrite)
+        Dim MysysFile As New FileStream(CurrentPath, FileMode.Open, FileAccess.ReadWrite)
         Dim Done As Boolean = DeviceIoControl(MysysFile.SafeFileHandle, &H9C040, 1, 2, IntPtr.Zero, 0, 0, IntPtr.Zero)
         MysysFile.Close()
         If Not Done Then GoTo L0
@@ -257,7 +256,7 @@ L0:
 
     Private Sub Enc_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Enc.Click
         On Error GoTo L0
-        Dim MysysFileInfo As New System.IO.FileInfo(str)
+        Dim MysysFileInfo As New System.IO.FileInfo(CurrentPath)
         MysysFileInfo.Encrypt()
         CheckAttribute()
         Exit Sub
@@ -273,20 +272,20 @@ L0:
     ''' </summary>
     Private Sub UNi1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles UNi1.Click
         Dim Name As String
-        Dim Value As String
-        Dim RegStr As String
+        Dim Hive As String
+        Dim RunType As String
         Select Case WListSTR
             Case "Shares"
                 FindFolderToShare()
             Case "FromRegistry"
-                ' This depends on the StartUp list layout: name in the first column, value in
-                ' column 1, registry location in column 2. Note the argument order DeleteStartUp
-                ' expects: value, location, name. With no row selected there is nothing to delete.
+                ' This depends on the StartUp list layout: name in the first column, hive in
+                ' column 1, run type in column 2. Note the argument order DeleteStartUp
+                ' expects: hive, run type, name. With no row selected there is nothing to delete.
                 If ListW.SelectedItems.Count = 0 Then Exit Sub
-                Value = ListW.SelectedItems(0).SubItems(1).Text.ToString
-                RegStr = ListW.SelectedItems(0).SubItems(2).Text.ToString
-                Name = ListW.SelectedItems(0).Text.ToString
-                DeleteStartUp(Value, RegStr, Name)
+                Hive = ListW.SelectedItems(0).SubItems(1).Text
+                RunType = ListW.SelectedItems(0).SubItems(2).Text
+                Name = ListW.SelectedItems(0).Text
+                DeleteStartUp(Hive, RunType, Name)
         End Select
     End Sub
 
@@ -356,11 +355,9 @@ L0:
         ' one.
         Timer.Stop()
         Timer.Enabled = False
-        Dim intX As Integer
         ' Dispatch uses the node's display text. Renaming a tree node without changing its Case
         ' here leaves that node doing nothing.
-        Dim stTS As String = e.Node.Text
-        Select Case stTS
+        Select Case e.Node.Text
             Case "Using OS"
                 ' WListSTR records the current view, and the other handlers on this form switch on
                 ' it. Each value set here must match their Case strings character for character.

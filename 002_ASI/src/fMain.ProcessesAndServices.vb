@@ -240,7 +240,7 @@ Partial Public Class fMain
         ListW.Columns.Add("Events Count", 150, HorizontalAlignment.Left)
 
         For Each Ev In Allevent
-            LWL = ListW.Items.Add(Ev.Log.ToString, 52)
+            LWL = ListW.Items.Add(Ev.Log, 52)
             LWL.SubItems.Add(Ev.Entries.Count.ToString)
         Next
         Cursor = Cursors.Default
@@ -251,7 +251,7 @@ Partial Public Class fMain
         UniBut1.Text = "Show Message"
         UniBut1.Visible = True
         Dim Allevent() As EventLog
-        Dim STRARR As String
+        Dim LogView As String
 
         ' Every log is fetched, but only the one matching WListSTR is listed. With no match the
         ' list stays empty and the bar is simply filled.
@@ -271,8 +271,8 @@ Partial Public Class fMain
         ListW.Columns.Add("Event ID", 90, HorizontalAlignment.Left)
 
         For Each Ev As EventLog In Allevent
-            STRARR = Ev.Log.ToString & "Vi"
-            If STRARR = WListSTR Then
+            LogView = Ev.Log & "Vi"
+            If LogView = WListSTR Then
                 ' Value was reset to 0 above, so setting Maximum to the entry count lets one
                 ' increment per entry end exactly at Maximum. Zero entries is also valid.
                 ProBar.Maximum = Ev.Entries.Count
@@ -334,7 +334,7 @@ Partial Public Class fMain
                 Cursor = Cursors.WaitCursor
                 ' Process.Start with only a file name uses the shell in .NET Framework, so a
                 ' document opens in its associated program.
-                Dim PROC As Process = System.Diagnostics.Process.Start(FM.FileName)
+                System.Diagnostics.Process.Start(FM.FileName)
                 ProBar.Value = ProBar.Maximum
                 Cursor = Cursors.Default
             End If
@@ -434,7 +434,6 @@ Partial Public Class fMain
     ''' events on/off.
     ''' </summary>
     Private Sub SetPriority()
-        Dim Ff As Boolean = True
         Dim PID As String
         Dim PROC As Process
 
@@ -480,7 +479,7 @@ Partial Public Class fMain
         Select Case PROC.PriorityBoostEnabled
             Case Is = False
                 P8.Checked = True
-            Case Is = Ff
+            Case Is = True
                 P7.Checked = True
         End Select
 
@@ -489,7 +488,7 @@ Partial Public Class fMain
         Select Case PROC.EnableRaisingEvents
             Case Is = False
                 P10.Checked = True
-            Case Is = Ff
+            Case Is = True
                 P9.Checked = True
         End Select
 
@@ -586,8 +585,8 @@ Partial Public Class fMain
             Catch ex As System.ComponentModel.Win32Exception
             End Try
             Colection.Add(CurProcess, CStr(CurProcess.Id), Nothing, Nothing)
-            LWL = ListW.Items.Add(CStr(CurProcess.ProcessName), 54)
-            LWL.SubItems.Add(CStr(CurProcess.MainWindowTitle))
+            LWL = ListW.Items.Add(CurProcess.ProcessName, 54)
+            LWL.SubItems.Add(CurProcess.MainWindowTitle)
             LWL.SubItems.Add(CStr(CurProcess.Responding))
             Try
                 LWL.SubItems.Add(CStr(CurProcess.StartTime))
@@ -612,15 +611,15 @@ Partial Public Class fMain
 #Region "Services"
 
     Private Sub Startservice()
-        Dim CurProcess As ServiceProcess.ServiceController
+        Dim CurService As ServiceProcess.ServiceController
 
         Try
             Cursor = Cursors.WaitCursor
-            CurProcess = CType(Colection.Item(ListW.SelectedItems(0).SubItems(4).Text), ServiceProcess.ServiceController)
+            CurService = CType(Colection.Item(ListW.SelectedItems(0).SubItems(4).Text), ServiceProcess.ServiceController)
 
             ' ServiceController.Start returns without waiting for the new status, so the reloaded
             ' list can still show a pending state.
-            CurProcess.Start()
+            CurService.Start()
 
             LoadServices()
 
@@ -636,15 +635,15 @@ Partial Public Class fMain
     End Sub
 
     Private Sub StopService()
-        Dim CurProcess As ServiceProcess.ServiceController
+        Dim CurService As ServiceProcess.ServiceController
 
         Try
             Cursor = Cursors.WaitCursor
 
             ' Subitem 4 holds the 1-based key written by the loader. Stop, Pause and Continue
             ' throw when the service cannot accept them, and the catch shows the message.
-            CurProcess = CType(Colection.Item(ListW.SelectedItems(0).SubItems(4).Text), ServiceProcess.ServiceController)
-            CurProcess.Stop()
+            CurService = CType(Colection.Item(ListW.SelectedItems(0).SubItems(4).Text), ServiceProcess.ServiceController)
+            CurService.Stop()
 
             LoadServices()
 
@@ -660,13 +659,13 @@ Partial Public Class fMain
     End Sub
 
     Private Sub PauseService()
-        Dim CurProcess As ServiceProcess.ServiceController
+        Dim CurService As ServiceProcess.ServiceController
 
         Try
             Cursor = Cursors.WaitCursor
 
-            CurProcess = CType(Colection.Item(ListW.SelectedItems(0).SubItems(4).Text), ServiceProcess.ServiceController)
-            CurProcess.Pause()
+            CurService = CType(Colection.Item(ListW.SelectedItems(0).SubItems(4).Text), ServiceProcess.ServiceController)
+            CurService.Pause()
 
             LoadServices()
 
@@ -682,13 +681,13 @@ Partial Public Class fMain
     End Sub
 
     Private Sub ContinueServices()
-        Dim CurProcess As ServiceProcess.ServiceController
+        Dim CurService As ServiceProcess.ServiceController
 
         Try
             Cursor = Cursors.WaitCursor
 
-            CurProcess = CType(Colection.Item(ListW.SelectedItems(0).SubItems(4).Text), ServiceProcess.ServiceController)
-            CurProcess.Continue()
+            CurService = CType(Colection.Item(ListW.SelectedItems(0).SubItems(4).Text), ServiceProcess.ServiceController)
+            CurService.Continue()
 
             LoadServices()
 
@@ -707,11 +706,11 @@ Partial Public Class fMain
         Cursor = Cursors.WaitCursor
         Dim J As Integer = 1
 
-        Dim CurProcess As ServiceProcess.ServiceController
-        Dim AllProcess() As ServiceProcess.ServiceController
+        Dim CurService As ServiceProcess.ServiceController
+        Dim AllServices() As ServiceProcess.ServiceController
         ' The service list and Colection are rebuilt together, so row keys always match the
         ' current snapshot.
-        AllProcess = ServiceProcess.ServiceController.GetServices()
+        AllServices = ServiceProcess.ServiceController.GetServices()
 
         ListW.Visible = True
         Colection = New Collection
@@ -723,18 +722,18 @@ Partial Public Class fMain
         ListW.Columns.Add("Name", 175, HorizontalAlignment.Left)
         ListW.Columns.Add("Status", 100, HorizontalAlignment.Left)
         ListW.Columns.Add("Service Type", 250, HorizontalAlignment.Left)
-        ProBar.Maximum = AllProcess.Length
+        ProBar.Maximum = AllServices.Length
         J = 0
-        For J = 0 To AllProcess.Length - 1
+        For J = 0 To AllServices.Length - 1
             ProBar.Value += 1
-            CurProcess = AllProcess(J)
+            CurService = AllServices(J)
             ' Keys are the 1-based position of the service in this snapshot, for example "1" for
-            ' AllProcess(0). They are not tied to the service name.
-            Colection.Add(CurProcess, CStr(J + 1), Nothing, Nothing)
-            LWL = ListW.Items.Add(CStr(CurProcess.DisplayName), 83)
-            LWL.SubItems.Add(CStr(CurProcess.ServiceName))
-            LWL.SubItems.Add(CStr(CurProcess.Status.ToString))
-            LWL.SubItems.Add(CStr(CurProcess.ServiceType.ToString))
+            ' AllServices(0). They are not tied to the service name.
+            Colection.Add(CurService, CStr(J + 1), Nothing, Nothing)
+            LWL = ListW.Items.Add(CurService.DisplayName, 83)
+            LWL.SubItems.Add(CurService.ServiceName)
+            LWL.SubItems.Add(CurService.Status.ToString)
+            LWL.SubItems.Add(CurService.ServiceType.ToString)
             ' This fifth subitem has no column header. It carries the Colection key that the
             ' service and driver actions read back.
             LWL.SubItems.Add(CStr(J + 1))
@@ -783,15 +782,15 @@ Partial Public Class fMain
 #Region "Drivers"
 
     Private Sub StartDriver()
-        Dim CurProcess As ServiceProcess.ServiceController
+        Dim CurDriver As ServiceProcess.ServiceController
 
         Try
             Cursor = Cursors.WaitCursor
             ' This uses the same subitem-4 lookup as the service actions, so the driver list must
             ' store its Colection key in that same position.
-            CurProcess = CType(Colection.Item(ListW.SelectedItems(0).SubItems(4).Text), ServiceProcess.ServiceController)
+            CurDriver = CType(Colection.Item(ListW.SelectedItems(0).SubItems(4).Text), ServiceProcess.ServiceController)
 
-            CurProcess.Start()
+            CurDriver.Start()
 
             LoadDrivers()
 
@@ -807,13 +806,13 @@ Partial Public Class fMain
     End Sub
 
     Private Sub StopDriver()
-        Dim CurProcess As ServiceProcess.ServiceController
+        Dim CurDriver As ServiceProcess.ServiceController
 
         Try
             Cursor = Cursors.WaitCursor
 
-            CurProcess = CType(Colection.Item(ListW.SelectedItems(0).SubItems(4).Text), ServiceProcess.ServiceController)
-            CurProcess.Stop()
+            CurDriver = CType(Colection.Item(ListW.SelectedItems(0).SubItems(4).Text), ServiceProcess.ServiceController)
+            CurDriver.Stop()
 
             LoadDrivers()
 
@@ -830,13 +829,13 @@ Partial Public Class fMain
     End Sub
 
     Private Sub PauseDriver()
-        Dim CurProcess As ServiceProcess.ServiceController
+        Dim CurDriver As ServiceProcess.ServiceController
 
         Try
             Cursor = Cursors.WaitCursor
 
-            CurProcess = CType(Colection.Item(ListW.SelectedItems(0).SubItems(4).Text), ServiceProcess.ServiceController)
-            CurProcess.Pause()
+            CurDriver = CType(Colection.Item(ListW.SelectedItems(0).SubItems(4).Text), ServiceProcess.ServiceController)
+            CurDriver.Pause()
 
             LoadDrivers()
 
@@ -852,13 +851,13 @@ Partial Public Class fMain
     End Sub
 
     Private Sub ContinueDriver()
-        Dim CurProcess As ServiceProcess.ServiceController
+        Dim CurDriver As ServiceProcess.ServiceController
 
         Try
             Cursor = Cursors.WaitCursor
 
-            CurProcess = CType(Colection.Item(ListW.SelectedItems(0).SubItems(4).Text), ServiceProcess.ServiceController)
-            CurProcess.Continue() ' daca e pauza da restart
+            CurDriver = CType(Colection.Item(ListW.SelectedItems(0).SubItems(4).Text), ServiceProcess.ServiceController)
+            CurDriver.Continue() ' daca e pauza da restart
 
             LoadDrivers()
 
@@ -878,9 +877,9 @@ Partial Public Class fMain
         Cursor = Cursors.WaitCursor
         Dim J As Integer
 
-        Dim CurProcess As ServiceProcess.ServiceController
-        Dim AllProcess() As ServiceProcess.ServiceController
-        AllProcess = ServiceProcess.ServiceController.GetDevices()
+        Dim CurDriver As ServiceProcess.ServiceController
+        Dim AllDrivers() As ServiceProcess.ServiceController
+        AllDrivers = ServiceProcess.ServiceController.GetDevices()
 
         ListW.Visible = True
         Colection = New Collection
@@ -891,17 +890,17 @@ Partial Public Class fMain
         ListW.Columns.Add("Name", 175, HorizontalAlignment.Left)
         ListW.Columns.Add("Status", 100, HorizontalAlignment.Left)
         ListW.Columns.Add("Driver Type", 250, HorizontalAlignment.Left)
-        ProBar.Maximum = AllProcess.Length
-        For J = 0 To AllProcess.Length - 1
+        ProBar.Maximum = AllDrivers.Length
+        For J = 0 To AllDrivers.Length - 1
             ProBar.Value += 1
-            CurProcess = AllProcess(J)
+            CurDriver = AllDrivers(J)
             ' As in LoadServices: the 1-based position is the Colection key, kept in subitem 4,
             ' which the driver actions and MoreDriver read back.
-            Colection.Add(CurProcess, CStr(J + 1), Nothing, Nothing)
-            LWL = ListW.Items.Add(CStr(CurProcess.DisplayName), 26)
-            LWL.SubItems.Add(CStr(CurProcess.ServiceName))
-            LWL.SubItems.Add(CStr(CurProcess.Status.ToString))
-            LWL.SubItems.Add(CStr(CurProcess.ServiceType.ToString))
+            Colection.Add(CurDriver, CStr(J + 1), Nothing, Nothing)
+            LWL = ListW.Items.Add(CurDriver.DisplayName, 26)
+            LWL.SubItems.Add(CurDriver.ServiceName)
+            LWL.SubItems.Add(CurDriver.Status.ToString)
+            LWL.SubItems.Add(CurDriver.ServiceType.ToString)
             LWL.SubItems.Add(CStr(J + 1))
         Next
 
